@@ -1,0 +1,55 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tabMenuMain As TabControl
+    Friend WithEvents tabMenuHome As TabPage
+    Friend WithEvents tabMenuEval As TabPage
+    Friend WithEvents tabMenuTools As TabPage
+    Friend WithEvents tabMenuHelp As TabPage
+    Friend WithEvents dtpDate As DateTimePicker
+    Friend WithEvents lblShow As Label
+    Friend WithEvents cmbShow As ComboBox
+    Friend WithEvents btnPrint As Button
+    Friend WithEvents btnOptions As Button
+    Friend WithEvents btnInfo As Button
+    Friend WithEvents tabTableMain As TabControl
+    Friend WithEvents tabIncome As TabPage
+    Friend WithEvents tabExpFix As TabPage
+    Friend WithEvents tabExpVar As TabPage
+    Friend WithEvents tabRewPoints As TabPage
+    Friend WithEvents lblTabIncSummary As Label
+    Friend WithEvents dgvIncome As DataGridView
+    Friend WithEvents lblTabExpFixSummary As Label
+    Friend WithEvents dgvExpFix As DataGridView
+    Friend WithEvents lblTabExpVarSummary As Label
+    Friend WithEvents dgvExpVar As DataGridView
+    Friend WithEvents grpNewItem As GroupBox
+    Friend WithEvents rdbExpFix As RadioButton
+    Friend WithEvents rdbIncome As RadioButton
+    Friend WithEvents rdbExpVar As RadioButton
+    Friend WithEvents btnAddIncExp As Button
+    Friend WithEvents grpSummary As GroupBox
+    Friend WithEvents txtNewItemAmount As TextBox
+    Friend WithEvents cmbSubCategory As ComboBox
+    Friend WithEvents cmbCategory As ComboBox
+    Friend WithEvents lblNewItemCurr As Label
+    Friend WithEvents txtNewItemRemarks As TextBox
+    Friend WithEvents lblSumIncome As Label
+    Friend WithEvents lblSumExpCurr As Label
+    Friend WithEvents lblSumIncCurr As Label
+    Friend WithEvents lblSumExpAmount As Label
+    Friend WithEvents lblSumIncAmount As Label
+    Friend WithEvents lblSumExpenses As Label
+    Friend WithEvents lblSumProfit As Label
+    Friend WithEvents lblSumProfitCurr As Label
+    Friend WithEvents lblSumProfitAmount As Label
+    Friend WithEvents cmnContextHeader As ContextMenuStrip
+    Friend WithEvents cmnResetColWidth As ToolStripMenuItem
+    Friend WithEvents btnOverView As Button
+    Friend WithEvents lblTabIncTotal As Label
+    Friend WithEvents lblTabIncAmount As Label
+    Friend WithEvents lblTabIncCurr As Label
+    Friend WithEvents lblTabExpFixTotal As Label
+    Friend WithEvents lblTabExpFixAmount As Label
+    Friend WithEvents lblTabExpFixCurr As Label
+End Class
