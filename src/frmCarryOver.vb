@@ -395,7 +395,7 @@ Public Class frmCarryOver
             ' roughly fills the 3 × 85 = 255 used by three columns.
             Me.dgvCarryOver.Columns(2).Width = 125
             Me.dgvCarryOver.Columns(3).Width = 125
-            Me.dgvCarryOver.Columns(4).Width = 0
+            Me.dgvCarryOver.Columns(4).Width = 5
         End If
 
         Me.dgvCarryOver.Columns(0).Width = 50

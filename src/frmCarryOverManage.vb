@@ -563,39 +563,39 @@ Public Class frmCarryOverManage
         'Spaltenbreite setzen
         If dgvIncome.ColumnCount = 7 Then
             ' Width is an Integer, so the product is rounded on assignment.
-            dgvIncome.Columns(0).Width = MainOptions.ColWidthIncCO_Categ * dgvIncome.Width
-            dgvIncome.Columns(1).Width = MainOptions.ColWidthIncCO_SubCateg * dgvIncome.Width
-            dgvIncome.Columns(2).Width = MainOptions.ColWidthIncCO_Remarks * dgvIncome.Width
-            dgvIncome.Columns(3).Width = MainOptions.ColWidthIncCO_Date * dgvIncome.Width
+            dgvIncome.Columns(0).Width = Math.Max(5, MainOptions.ColWidthIncCO_Categ * dgvIncome.Width)
+            dgvIncome.Columns(1).Width = Math.Max(5, MainOptions.ColWidthIncCO_SubCateg * dgvIncome.Width)
+            dgvIncome.Columns(2).Width = Math.Max(5, MainOptions.ColWidthIncCO_Remarks * dgvIncome.Width)
+            dgvIncome.Columns(3).Width = Math.Max(5, MainOptions.ColWidthIncCO_Date * dgvIncome.Width)
             If MainOptions.ColWidthIncCO_Amount * dgvIncome.Width < dblMinWidthAmount Then
                 dgvIncome.Columns(4).Width = dblMinWidthAmount
             Else
-                dgvIncome.Columns(4).Width = MainOptions.ColWidthIncCO_Amount * dgvIncome.Width
+                dgvIncome.Columns(4).Width = Math.Max(5, MainOptions.ColWidthIncCO_Amount * dgvIncome.Width)
             End If
             If MainOptions.ColWidthIncCO_Curr * dgvIncome.Width < dblMinWidthDate Then
                 dgvIncome.Columns(5).Width = dblMinWidthDate
             Else
-                dgvIncome.Columns(5).Width = MainOptions.ColWidthIncCO_Curr * dgvIncome.Width
+                dgvIncome.Columns(5).Width = Math.Max(5, MainOptions.ColWidthIncCO_Curr * dgvIncome.Width)
             End If
-            dgvIncome.Columns(6).Width = MainOptions.ColWidthIncCO_Interv * dgvIncome.Width
+            dgvIncome.Columns(6).Width = Math.Max(5, MainOptions.ColWidthIncCO_Interv * dgvIncome.Width)
         End If
 
         If dgvExpFix.ColumnCount = 7 Then
-            dgvExpFix.Columns(0).Width = MainOptions.ColWidthExpFixCO_Categ * dgvExpFix.Width
-            dgvExpFix.Columns(1).Width = MainOptions.ColWidthExpFixCO_SubCateg * dgvExpFix.Width
-            dgvExpFix.Columns(2).Width = MainOptions.ColWidthExpFixCO_Remarks * dgvExpFix.Width
-            dgvExpFix.Columns(3).Width = MainOptions.ColWidthExpFixCO_Date * dgvExpFix.Width
+            dgvExpFix.Columns(0).Width = Math.Max(5, MainOptions.ColWidthExpFixCO_Categ * dgvExpFix.Width)
+            dgvExpFix.Columns(1).Width = Math.Max(5, MainOptions.ColWidthExpFixCO_SubCateg * dgvExpFix.Width)
+            dgvExpFix.Columns(2).Width = Math.Max(5, MainOptions.ColWidthExpFixCO_Remarks * dgvExpFix.Width)
+            dgvExpFix.Columns(3).Width = Math.Max(5, MainOptions.ColWidthExpFixCO_Date * dgvExpFix.Width)
             If MainOptions.ColWidthExpFixCO_Amount * dgvExpFix.Width < dblMinWidthAmount Then
                 dgvExpFix.Columns(4).Width = dblMinWidthAmount
             Else
-                dgvExpFix.Columns(4).Width = MainOptions.ColWidthExpFixCO_Amount * dgvExpFix.Width
+                dgvExpFix.Columns(4).Width = Math.Max(5, MainOptions.ColWidthExpFixCO_Amount * dgvExpFix.Width)
             End If
             If MainOptions.ColWidthExpFixCO_Curr * dgvExpFix.Width < dblMinWidthDate Then
                 dgvExpFix.Columns(5).Width = dblMinWidthDate
             Else
-                dgvExpFix.Columns(5).Width = MainOptions.ColWidthExpFixCO_Curr * dgvExpFix.Width
+                dgvExpFix.Columns(5).Width = Math.Max(5, MainOptions.ColWidthExpFixCO_Curr * dgvExpFix.Width)
             End If
-            dgvExpFix.Columns(6).Width = MainOptions.ColWidthExpFixCO_Interv * dgvExpFix.Width
+            dgvExpFix.Columns(6).Width = Math.Max(5, MainOptions.ColWidthExpFixCO_Interv * dgvExpFix.Width)
         End If
 
     End Sub

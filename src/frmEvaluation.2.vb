@@ -1,10 +1,6 @@
 Partial Public Class frmEvaluation
     Inherits System.Windows.Forms.Form
 
-    Property EvalName As String
-    Property StartDate As Date
-    Property EndDate As Date
-    Property RemoteAccess As Boolean
     Property TableName As String
 
     Private Sub frmEvaluation_Load(sender As Object, e As EventArgs) Handles MyBase.Load

@@ -102,10 +102,10 @@ Partial Public Class frmEvaluation
 
 
             'First Column (Income)
-            If Shadow = True Then ChartGraphic.FillRectangle(ShadowBrush, intstartwidth + columnDist / 2 + shadowDist, picEval.Height - 0.1 * intViewHeight + shadowDist - ((SumInc + Math.Abs(intMinVal)) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8, columnWidth * intViewWidth, (SumInc / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8 - shadowDist)
+            If Shadow = True Then ChartGraphic.FillRectangle(ShadowBrush, intstartwidth + columnDist / 2 + shadowDist, picEval.Height - 0.1! * intViewHeight + shadowDist - ((SumInc + Math.Abs(intMinVal)) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8!, columnWidth * intViewWidth, (SumInc / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8! - shadowDist)
             ' The top is moved up by (value + |min|) while the height is only value, so the column
             ' stands on the raised zero line, not on the bottom margin.
-            ChartGraphic.FillRectangle(Col1Brush, intstartwidth + columnDist / 2, picEval.Height - 0.1 * intViewHeight - ((SumInc + Math.Abs(intMinVal)) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8, columnWidth * intViewWidth, (SumInc / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8)
+            ChartGraphic.FillRectangle(Col1Brush, intstartwidth + columnDist / 2, picEval.Height - 0.1! * intViewHeight - ((SumInc + Math.Abs(intMinVal)) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8!, columnWidth * intViewWidth, (SumInc / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8!)
             ' The name sits 0.02 of the height below the zero line, under the column.
             ChartGraphic.DrawString(strLoss(0), Font1, TextBrush, intstartwidth + columnDist / 2 + columnWidth * intViewWidth / 2 - ChartGraphic.MeasureString(strLoss(0), Font1).Width / 2, picEval.Height - 0.08 * intViewHeight - (Math.Abs(intMinVal) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8)
             ' The amount is written 0.05 of the height above the column top.
@@ -115,24 +115,24 @@ Partial Public Class frmEvaluation
             intstartwidth += columnWidth * intViewWidth + columnDist
 
             'second Column (Expenses (fix))
-            If Shadow = True Then ChartGraphic.FillRectangle(ShadowBrush, intstartwidth + columnDist / 2 + shadowDist, picEval.Height - 0.1 * intViewHeight + shadowDist - ((SumExpFix + Math.Abs(intMinVal)) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8, columnWidth * intViewWidth, (SumExpFix / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8 - shadowDist)
-            ChartGraphic.FillRectangle(Col2Brush, intstartwidth + columnDist / 2, picEval.Height - 0.1 * intViewHeight - ((SumExpFix + Math.Abs(intMinVal)) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8, columnWidth * intViewWidth, (SumExpFix / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8)
+            If Shadow = True Then ChartGraphic.FillRectangle(ShadowBrush, intstartwidth + columnDist / 2 + shadowDist, picEval.Height - 0.1! * intViewHeight + shadowDist - ((SumExpFix + Math.Abs(intMinVal)) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8!, columnWidth * intViewWidth, (SumExpFix / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8! - shadowDist)
+            ChartGraphic.FillRectangle(Col2Brush, intstartwidth + columnDist / 2, picEval.Height - 0.1! * intViewHeight - ((SumExpFix + Math.Abs(intMinVal)) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8!, columnWidth * intViewWidth, (SumExpFix / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8!)
             ChartGraphic.DrawString(strLoss(1), Font1, TextBrush, intstartwidth + columnDist / 2 + columnWidth * intViewWidth / 2 - ChartGraphic.MeasureString(strLoss(1), Font1).Width / 2, picEval.Height - 0.08 * intViewHeight - (Math.Abs(intMinVal) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8)
             If GraphicOptions.OvervShowValues = True Then ChartGraphic.DrawString(Format(SumExpFix, "0.00") & " " & MainOptions.DefCurr.Name, Font1, TextBrush, intstartwidth + columnDist / 2 + columnWidth * intViewWidth / 2 - ChartGraphic.MeasureString(Format(SumExpFix, "0.00") & " " & MainOptions.DefCurr.Name, Font1).Width / 2, picEval.Height - 0.15 * intViewHeight - ((SumExpFix + Math.Abs(intMinVal)) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8)
             intstartwidth += columnWidth * intViewWidth + columnDist
 
             'Third Column (Expenses (var))
-            If Shadow = True Then ChartGraphic.FillRectangle(ShadowBrush, intstartwidth + columnDist / 2 + shadowDist, picEval.Height - 0.1 * intViewHeight + shadowDist - ((SumExpVar + Math.Abs(intMinVal)) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8, columnWidth * intViewWidth, (SumExpVar / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8 - shadowDist)
-            ChartGraphic.FillRectangle(Col3Brush, intstartwidth + columnDist / 2, picEval.Height - 0.1 * intViewHeight - ((SumExpVar + Math.Abs(intMinVal)) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8, columnWidth * intViewWidth, (SumExpVar / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8)
+            If Shadow = True Then ChartGraphic.FillRectangle(ShadowBrush, intstartwidth + columnDist / 2 + shadowDist, picEval.Height - 0.1! * intViewHeight + shadowDist - ((SumExpVar + Math.Abs(intMinVal)) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8!, columnWidth * intViewWidth, (SumExpVar / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8! - shadowDist)
+            ChartGraphic.FillRectangle(Col3Brush, intstartwidth + columnDist / 2, picEval.Height - 0.1! * intViewHeight - ((SumExpVar + Math.Abs(intMinVal)) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8!, columnWidth * intViewWidth, (SumExpVar / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8!)
             ChartGraphic.DrawString(strLoss(2), Font1, TextBrush, intstartwidth + columnDist / 2 + columnWidth * intViewWidth / 2 - ChartGraphic.MeasureString(strLoss(2), Font1).Width / 2, picEval.Height - 0.08 * intViewHeight - (Math.Abs(intMinVal) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8)
             If GraphicOptions.OvervShowValues = True Then ChartGraphic.DrawString(Format(SumExpVar, "0.00") & " " & MainOptions.DefCurr.Name, Font1, TextBrush, intstartwidth + columnDist / 2 + columnWidth * intViewWidth / 2 - ChartGraphic.MeasureString(Format(SumExpVar, "0.00") & " " & MainOptions.DefCurr.Name, Font1).Width / 2, picEval.Height - 0.15 * intViewHeight - ((SumExpVar + Math.Abs(intMinVal)) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8)
             intstartwidth += columnWidth * intViewWidth + columnDist
 
             'Fourth Column (Loss)
-            If Shadow = True Then ChartGraphic.FillRectangle(ShadowBrush, intstartwidth + columnDist / 2 + shadowDist, picEval.Height - 0.1 * intViewHeight - ((Math.Abs(intMinVal)) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8, columnWidth * intViewWidth, ((Math.Abs(intMinVal)) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8 + shadowDist)
+            If Shadow = True Then ChartGraphic.FillRectangle(ShadowBrush, intstartwidth + columnDist / 2 + shadowDist, picEval.Height - 0.1! * intViewHeight - ((Math.Abs(intMinVal)) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8!, columnWidth * intViewWidth, ((Math.Abs(intMinVal)) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8! + shadowDist)
             ' The fourth column hangs from the zero line down by |intMinVal|. That equals the loss
             ' only when the balance is the smallest of the four values.
-            ChartGraphic.FillRectangle(Col4Brush, intstartwidth + columnDist / 2, picEval.Height - 0.1 * intViewHeight - ((Math.Abs(intMinVal)) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8, columnWidth * intViewWidth, ((Math.Abs(intMinVal)) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8)
+            ChartGraphic.FillRectangle(Col4Brush, intstartwidth + columnDist / 2, picEval.Height - 0.1! * intViewHeight - ((Math.Abs(intMinVal)) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8!, columnWidth * intViewWidth, ((Math.Abs(intMinVal)) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8!)
             ' Because the bar hangs below the zero line, its name goes above it (0.15 of the
             ' height).
             ChartGraphic.DrawString(strLoss(3), Font1, TextBrush, intstartwidth + columnDist / 2 + columnWidth * intViewWidth / 2 - ChartGraphic.MeasureString(strLoss(3), Font1).Width / 2, picEval.Height - 0.15 * intViewHeight - (Math.Abs(intMinVal) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8)
@@ -141,7 +141,7 @@ Partial Public Class frmEvaluation
             If GraphicOptions.OvervShowValues = True Then ChartGraphic.DrawString(Format(SumInc - (SumExpFix + SumExpVar), "0.00") & " " & MainOptions.DefCurr.Name, Font1, TextBrush, intstartwidth + columnDist / 2 + columnWidth * intViewWidth / 2 - ChartGraphic.MeasureString(Format(SumInc - (SumExpFix + SumExpVar), "0.00") & " " & MainOptions.DefCurr.Name, Font1).Width / 2, picEval.Height - 0.07 * intViewHeight)
             ' The zero line runs from the left margin to the right margin at the same height the
             ' columns stand on.
-            ChartGraphic.DrawLine(LinePen, startwidth * intViewWidth, picEval.Height - 0.1 * intViewHeight - (Math.Abs(intMinVal) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8, intViewWidth - startwidth * intViewWidth, picEval.Height - 0.1 * intViewHeight - (Math.Abs(intMinVal) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8)
+            ChartGraphic.DrawLine(LinePen, startwidth * intViewWidth, picEval.Height - 0.1! * intViewHeight - (Math.Abs(intMinVal) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8!, intViewWidth - startwidth * intViewWidth, picEval.Height - 0.1! * intViewHeight - (Math.Abs(intMinVal) / (intMaxVal + Math.Abs(intMinVal))) * intViewHeight * 0.8!)
         Else
 
 
@@ -151,39 +151,39 @@ Partial Public Class frmEvaluation
 
 
             'First Column (Income)
-            If Shadow = True Then ChartGraphic.FillRectangle(ShadowBrush, intstartwidth + columnDist / 2 + shadowDist, picEval.Height - 0.1 * intViewHeight + shadowDist - (SumInc / intMaxVal) * intViewHeight * 0.8, columnWidth * intViewWidth, (SumInc / intMaxVal) * intViewHeight * 0.8 - shadowDist)
+            If Shadow = True Then ChartGraphic.FillRectangle(ShadowBrush, intstartwidth + columnDist / 2 + shadowDist, picEval.Height - 0.1! * intViewHeight + shadowDist - (SumInc / intMaxVal) * intViewHeight * 0.8!, columnWidth * intViewWidth, (SumInc / intMaxVal) * intViewHeight * 0.8! - shadowDist)
             ' Here no value is negative, so everything is scaled by intMaxVal alone and stands on
             ' the bottom margin. With a height of 300, the largest column is 240 px tall.
-            ChartGraphic.FillRectangle(Col1Brush, intstartwidth + columnDist / 2, picEval.Height - 0.1 * intViewHeight - (SumInc / intMaxVal) * intViewHeight * 0.8, columnWidth * intViewWidth, (SumInc / intMaxVal) * intViewHeight * 0.8)
+            ChartGraphic.FillRectangle(Col1Brush, intstartwidth + columnDist / 2, picEval.Height - 0.1! * intViewHeight - (SumInc / intMaxVal) * intViewHeight * 0.8!, columnWidth * intViewWidth, (SumInc / intMaxVal) * intViewHeight * 0.8!)
             ChartGraphic.DrawString(strLoss(0), Font1, TextBrush, intstartwidth + columnDist / 2 + columnWidth * intViewWidth / 2 - ChartGraphic.MeasureString(strLoss(0), Font1).Width / 2, picEval.Height - 0.08 * intViewHeight)
             If GraphicOptions.OvervShowValues = True Then ChartGraphic.DrawString(Format(SumInc, "0.00") & " " & MainOptions.DefCurr.Name, Font1, TextBrush, intstartwidth + columnDist / 2 + columnWidth * intViewWidth / 2 - ChartGraphic.MeasureString(Format(SumInc, "0.00") & " " & MainOptions.DefCurr.Name, Font1).Width / 2, picEval.Height - 0.15 * intViewHeight - (SumInc / intMaxVal) * intViewHeight * 0.8)
             intstartwidth += columnWidth * intViewWidth + columnDist
 
             'second Column (Expenses (fix))
-            If Shadow = True Then ChartGraphic.FillRectangle(ShadowBrush, intstartwidth + columnDist / 2 + shadowDist, picEval.Height - 0.1 * intViewHeight + shadowDist - (SumExpFix / intMaxVal) * intViewHeight * 0.8, columnWidth * intViewWidth, (SumExpFix / intMaxVal) * intViewHeight * 0.8 - shadowDist)
-            ChartGraphic.FillRectangle(Col2Brush, intstartwidth + columnDist / 2, picEval.Height - 0.1 * intViewHeight - (SumExpFix / intMaxVal) * intViewHeight * 0.8, columnWidth * intViewWidth, (SumExpFix / intMaxVal) * intViewHeight * 0.8)
+            If Shadow = True Then ChartGraphic.FillRectangle(ShadowBrush, intstartwidth + columnDist / 2 + shadowDist, picEval.Height - 0.1! * intViewHeight + shadowDist - (SumExpFix / intMaxVal) * intViewHeight * 0.8!, columnWidth * intViewWidth, (SumExpFix / intMaxVal) * intViewHeight * 0.8! - shadowDist)
+            ChartGraphic.FillRectangle(Col2Brush, intstartwidth + columnDist / 2, picEval.Height - 0.1! * intViewHeight - (SumExpFix / intMaxVal) * intViewHeight * 0.8!, columnWidth * intViewWidth, (SumExpFix / intMaxVal) * intViewHeight * 0.8!)
             ChartGraphic.DrawString(strLoss(1), Font1, TextBrush, intstartwidth + columnDist / 2 + columnWidth * intViewWidth / 2 - ChartGraphic.MeasureString(strLoss(1), Font1).Width / 2, picEval.Height - 0.08 * intViewHeight)
             If GraphicOptions.OvervShowValues = True Then ChartGraphic.DrawString(Format(SumExpFix, "0.00") & " " & MainOptions.DefCurr.Name, Font1, TextBrush, intstartwidth + columnDist / 2 + columnWidth * intViewWidth / 2 - ChartGraphic.MeasureString(Format(SumExpFix, "0.00") & " " & MainOptions.DefCurr.Name, Font1).Width / 2, picEval.Height - 0.15 * intViewHeight - (SumExpFix / intMaxVal) * intViewHeight * 0.8)
             intstartwidth += columnWidth * intViewWidth + columnDist
 
             'Third Column (Expenses (var))
-            If Shadow = True Then ChartGraphic.FillRectangle(ShadowBrush, intstartwidth + columnDist / 2 + shadowDist, picEval.Height - 0.1 * intViewHeight + shadowDist - (SumExpVar / intMaxVal) * intViewHeight * 0.8, columnWidth * intViewWidth, (SumExpVar / intMaxVal) * intViewHeight * 0.8 - shadowDist)
-            ChartGraphic.FillRectangle(Col3Brush, intstartwidth + columnDist / 2, picEval.Height - 0.1 * intViewHeight - (SumExpVar / intMaxVal) * intViewHeight * 0.8, columnWidth * intViewWidth, (SumExpVar / intMaxVal) * intViewHeight * 0.8)
+            If Shadow = True Then ChartGraphic.FillRectangle(ShadowBrush, intstartwidth + columnDist / 2 + shadowDist, picEval.Height - 0.1! * intViewHeight + shadowDist - (SumExpVar / intMaxVal) * intViewHeight * 0.8!, columnWidth * intViewWidth, (SumExpVar / intMaxVal) * intViewHeight * 0.8! - shadowDist)
+            ChartGraphic.FillRectangle(Col3Brush, intstartwidth + columnDist / 2, picEval.Height - 0.1! * intViewHeight - (SumExpVar / intMaxVal) * intViewHeight * 0.8!, columnWidth * intViewWidth, (SumExpVar / intMaxVal) * intViewHeight * 0.8!)
             ChartGraphic.DrawString(strLoss(2), Font1, TextBrush, intstartwidth + columnDist / 2 + columnWidth * intViewWidth / 2 - ChartGraphic.MeasureString(strLoss(2), Font1).Width / 2, picEval.Height - 0.08 * intViewHeight)
             If GraphicOptions.OvervShowValues = True Then ChartGraphic.DrawString(Format(SumExpVar, "0.00") & " " & MainOptions.DefCurr.Name, Font1, TextBrush, intstartwidth + columnDist / 2 + columnWidth * intViewWidth / 2 - ChartGraphic.MeasureString(Format(SumExpVar, "0.00") & " " & MainOptions.DefCurr.Name, Font1).Width / 2, picEval.Height - 0.15 * intViewHeight - (SumExpVar / intMaxVal) * intViewHeight * 0.8)
             intstartwidth += columnWidth * intViewWidth + columnDist
 
             'Fourth Column (Profit)
-            If Shadow = True Then ChartGraphic.FillRectangle(ShadowBrush, intstartwidth + columnDist / 2 + shadowDist, picEval.Height - 0.1 * intViewHeight + shadowDist - ((SumInc - (SumExpFix + SumExpVar)) / intMaxVal) * intViewHeight * 0.8, columnWidth * intViewWidth, ((SumInc - (SumExpFix + SumExpVar)) / intMaxVal) * intViewHeight * 0.8 - shadowDist)
+            If Shadow = True Then ChartGraphic.FillRectangle(ShadowBrush, intstartwidth + columnDist / 2 + shadowDist, picEval.Height - 0.1! * intViewHeight + shadowDist - ((SumInc - (SumExpFix + SumExpVar)) / intMaxVal) * intViewHeight * 0.8!, columnWidth * intViewWidth, ((SumInc - (SumExpFix + SumExpVar)) / intMaxVal) * intViewHeight * 0.8! - shadowDist)
             ' The profit column uses the same scale as the other three. A balance of exactly 0
             ' gives a column of height 0.
-            ChartGraphic.FillRectangle(Col4Brush, intstartwidth + columnDist / 2, picEval.Height - 0.1 * intViewHeight - ((SumInc - (SumExpFix + SumExpVar)) / intMaxVal) * intViewHeight * 0.8, columnWidth * intViewWidth, ((SumInc - (SumExpFix + SumExpVar)) / intMaxVal) * intViewHeight * 0.8)
+            ChartGraphic.FillRectangle(Col4Brush, intstartwidth + columnDist / 2, picEval.Height - 0.1! * intViewHeight - ((SumInc - (SumExpFix + SumExpVar)) / intMaxVal) * intViewHeight * 0.8!, columnWidth * intViewWidth, ((SumInc - (SumExpFix + SumExpVar)) / intMaxVal) * intViewHeight * 0.8!)
             ChartGraphic.DrawString(strLoss(4), Font1, TextBrush, intstartwidth + columnDist / 2 + columnWidth * intViewWidth / 2 - ChartGraphic.MeasureString(strLoss(4), Font1).Width / 2, picEval.Height - 0.08 * intViewHeight)
             If GraphicOptions.OvervShowValues = True Then ChartGraphic.DrawString(Format(SumInc - (SumExpFix + SumExpVar), "0.00") & " " & MainOptions.DefCurr.Name, Font1, TextBrush, intstartwidth + columnDist / 2 + columnWidth * intViewWidth / 2 - ChartGraphic.MeasureString(Format(SumInc - (SumExpFix + SumExpVar), "0.00") & " " & MainOptions.DefCurr.Name, Font1).Width / 2, picEval.Height - 0.15 * intViewHeight - ((SumInc - (SumExpFix + SumExpVar)) / intMaxVal) * intViewHeight * 0.8)
             intstartwidth += columnWidth * intViewWidth + columnDist
             ' The axis lies on the bottom margin, 0.1 of the height above the picture's lower
             ' edge.
-            ChartGraphic.DrawLine(LinePen, startwidth * intViewWidth, picEval.Height - 0.1 * intViewHeight, intViewWidth - startwidth * intViewWidth, picEval.Height - 0.1 * intViewHeight)
+            ChartGraphic.DrawLine(LinePen, startwidth * intViewWidth, picEval.Height - 0.1! * intViewHeight, intViewWidth - startwidth * intViewWidth, picEval.Height - 0.1! * intViewHeight)
         End If
 
         ' The Graphics passed in is disposed here, so the caller must not draw with it after this

@@ -6,9 +6,6 @@ Partial Public Class frmEvaluation
 
     'Variables for current evaluation
     'Variables for additional information
-    Public Property EvalName As String
-    Public Property StartDate As Date
-    Public Property EndDate As Date
 
     ''' <summary>
     ''' Maps a pointer position on the evaluation chart to the amount under it. It returns "" when

@@ -251,7 +251,7 @@ Partial Public Class frmMain
             ' pixel count. For example, 0.25 × 800 gives 200 px.
             GridView.Columns.Item(1).Width = MainOptions.ColWidthInc_Categ * dgvIncome.Width
             GridView.Columns.Item(2).Width = MainOptions.ColWidthInc_SubCateg * dgvIncome.Width
-            GridView.Columns.Item(3).Width = MainOptions.ColWidthInc_Remarks * dgvIncome.Width
+            GridView.Columns.Item(3).Width = Math.Max(5, MainOptions.ColWidthInc_Remarks * dgvIncome.Width)
             GridView.Columns.Item(4).Width = MainOptions.ColWidthInc_Date * dgvIncome.Width
             GridView.Columns.Item(5).Width = MainOptions.ColWidthInc_Amount * dgvIncome.Width
             GridView.Columns.Item(6).Width = MainOptions.ColWidthInc_Curr * dgvIncome.Width
@@ -272,7 +272,7 @@ Partial Public Class frmMain
         ElseIf GridView.Name = "dgvExpFix" Then
             GridView.Columns.Item(1).Width = MainOptions.ColWidthExpFix_Categ * dgvExpFix.Width
             GridView.Columns.Item(2).Width = MainOptions.ColWidthExpFix_SubCateg * dgvExpFix.Width
-            GridView.Columns.Item(3).Width = MainOptions.ColWidthExpFix_Remarks * dgvExpFix.Width
+            GridView.Columns.Item(3).Width = Math.Max(5, MainOptions.ColWidthExpFix_Remarks * dgvExpFix.Width)
             GridView.Columns.Item(4).Width = MainOptions.ColWidthExpFix_Date * dgvExpFix.Width
             GridView.Columns.Item(5).Width = MainOptions.ColWidthExpFix_Amount * dgvExpFix.Width
             GridView.Columns.Item(6).Width = MainOptions.ColWidthExpFix_Curr * dgvExpFix.Width
@@ -292,7 +292,7 @@ Partial Public Class frmMain
         ElseIf GridView.Name = "dgvExpVar" Then
             GridView.Columns.Item(1).Width = MainOptions.ColWidthExpVar_Categ * dgvExpVar.Width
             GridView.Columns.Item(2).Width = MainOptions.ColWidthExpVar_SubCateg * dgvExpVar.Width
-            GridView.Columns.Item(3).Width = MainOptions.ColWidthExpVar_Remarks * dgvExpVar.Width
+            GridView.Columns.Item(3).Width = Math.Max(5, MainOptions.ColWidthExpVar_Remarks * dgvExpVar.Width)
             GridView.Columns.Item(4).Width = MainOptions.ColWidthExpVar_Date * dgvExpVar.Width
             GridView.Columns.Item(5).Width = MainOptions.ColWidthExpVar_Amount * dgvExpVar.Width
             GridView.Columns.Item(6).Width = MainOptions.ColWidthExpVar_Curr * dgvExpVar.Width
@@ -364,7 +364,7 @@ Partial Public Class frmMain
         If dgvIncome.ColumnCount = 7 Then '   Entpricht Not Nothing
             dgvIncome.Columns.Item(1).Width = MainOptions.ColWidthInc_Categ * dgvIncome.Width
             dgvIncome.Columns.Item(2).Width = MainOptions.ColWidthInc_SubCateg * dgvIncome.Width
-            dgvIncome.Columns.Item(3).Width = MainOptions.ColWidthInc_Remarks * dgvIncome.Width
+            dgvIncome.Columns.Item(3).Width = Math.Max(5, MainOptions.ColWidthInc_Remarks * dgvIncome.Width)
             dgvIncome.Columns.Item(4).Width = MainOptions.ColWidthInc_Date * dgvIncome.Width
 
             '   Amount
@@ -386,7 +386,7 @@ Partial Public Class frmMain
         If dgvExpFix.ColumnCount = 7 Then '   Entpricht Not Nothing
             dgvExpFix.Columns.Item(1).Width = MainOptions.ColWidthExpFix_Categ * dgvExpFix.Width
             dgvExpFix.Columns.Item(2).Width = MainOptions.ColWidthExpFix_SubCateg * dgvExpFix.Width
-            dgvExpFix.Columns.Item(3).Width = MainOptions.ColWidthExpFix_Remarks * dgvExpFix.Width
+            dgvExpFix.Columns.Item(3).Width = Math.Max(5, MainOptions.ColWidthExpFix_Remarks * dgvExpFix.Width)
             dgvExpFix.Columns.Item(4).Width = MainOptions.ColWidthExpFix_Date * dgvExpFix.Width
 
             '   Amount
@@ -407,7 +407,7 @@ Partial Public Class frmMain
         If dgvExpVar.ColumnCount = 7 Then '   Entpricht Not Nothing
             dgvExpVar.Columns.Item(1).Width = MainOptions.ColWidthExpVar_Categ * dgvExpVar.Width
             dgvExpVar.Columns.Item(2).Width = MainOptions.ColWidthExpVar_SubCateg * dgvExpVar.Width
-            dgvExpVar.Columns.Item(3).Width = MainOptions.ColWidthExpVar_Remarks * dgvExpVar.Width
+            dgvExpVar.Columns.Item(3).Width = Math.Max(5, MainOptions.ColWidthExpVar_Remarks * dgvExpVar.Width)
             dgvExpVar.Columns.Item(4).Width = MainOptions.ColWidthExpVar_Date * dgvExpVar.Width
 
             '   Amount

@@ -101,10 +101,10 @@ Partial Public Class frmMain
             dgvRewPoints.Columns(2).DefaultCellStyle.Font = New Font(Font, FontStyle.Underline)
 
             'Define col width saved in database
-            dgvRewPoints.Columns(0).Width = CInt(MainOptions.ColWidthRewName * dgvRewPoints.Width) 'Name
+            dgvRewPoints.Columns(0).Width = CInt(Math.Max(5, MainOptions.ColWidthRewName * dgvRewPoints.Width)) 'Name
             ' Stored widths are fractions of the grid width. Example: 0.4 × 500 gives 200 pixels.
-            dgvRewPoints.Columns(1).Width = CInt(MainOptions.ColWidthRewBalance * dgvRewPoints.Width) 'Punktestand
-            dgvRewPoints.Columns(2).Width = CInt(MainOptions.ColWidthRewLink * dgvRewPoints.Width) 'Link
+            dgvRewPoints.Columns(1).Width = CInt(Math.Max(5, MainOptions.ColWidthRewBalance * dgvRewPoints.Width)) 'Punktestand
+            dgvRewPoints.Columns(2).Width = CInt(Math.Max(5, MainOptions.ColWidthRewLink * dgvRewPoints.Width)) 'Link
 
             ' A direction of 1 sorts ascending and any other value descending. SortRewColumn must
             ' be 0 to 2.

@@ -1,0 +1,52 @@
+''' <summary>
+''' Points the program's HomePath at a fresh temporary folder, as a first start on an empty
+''' machine would find it, and answers the dialogs that the program opens.
+''' </summary>
+Friend Module TestHome
+    Friend Function Fresh() As String
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), "hab-test-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Folder)
+        HomePath = Folder & "\"
+        Return Folder
+    End Function
+
+    ''' <summary>Creates the main window and shows it, as the program's start does.</summary>
+    Friend Function StartMain() As frmMain
+        Dim Main As New frmMain
+        Main.Show()
+        Application.DoEvents()
+        Return Main
+    End Function
+
+    ''' <summary>
+    ''' Runs Handler on the next modal window that opens (a dialog or a message box), from a
+    ''' timer of the modal loop, so that ShowDialog or MsgBox returns to the code under test.
+    ''' </summary>
+    Friend Sub OnDialog(Handler As Action(Of Form))
+        Dim Known As New List(Of Form)(Application.OpenForms.Cast(Of Form)())
+        Dim Ticker As New Timer With {.Interval = 50}
+        AddHandler Ticker.Tick,
+            Sub()
+                For Each Candidate As Form In Application.OpenForms
+                    If Candidate.Visible AndAlso Candidate.Modal AndAlso Not Known.Contains(Candidate) Then
+                        Ticker.Stop()
+                        Ticker.Dispose()
+                        Handler(Candidate)
+                        Exit Sub
+                    End If
+                Next
+            End Sub
+        Ticker.Start()
+    End Sub
+
+    ''' <summary>Clicks the button of Dialog whose text, without its access key mark, is Caption.</summary>
+    Friend Sub Click(Dialog As Control, Caption As String)
+        For Each Child As Control In Dialog.Controls
+            If TypeOf Child Is Button AndAlso Child.Text.Replace("&", "") = Caption Then
+                DirectCast(Child, Button).PerformClick()
+                Exit Sub
+            End If
+            If Child.HasChildren Then Click(Child, Caption)
+        Next
+    End Sub
+End Module
