@@ -4,7 +4,7 @@
 Public Class frmInfo
     Private Sub frmInfo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ApplicationTitle.Text = "Household Accounting Book"
-        Version.Text = "Version " & My.Application.Info.Version.ToString()
+        Version.Text = "Version " & My.Application.Info.Version.ToString(3)
         Copyright.Text = "Copyright © 2021,  TorviRo"
         Select Case MainOptions.Language
             Case "Deutsch"
