@@ -355,6 +355,7 @@ Public Class frmEvalSubCateg
         Dim Font_Text As New Drawing.Font("Arial", 12, FontStyle.Bold)
         Dim Pen_Border As New Pen(Color.Black)
         Dim b_TabLegend() As Boolean = Nothing
+        SetPrintUnits(e.Graphics)
         '' *******************************************************************************************
         lng_PaperSizeWidth = prdEvalSubCateg.DefaultPageSettings.PaperSize.Width 'Breite A4: 827
         ' PaperSize values are in hundredths of an inch.
@@ -646,7 +647,7 @@ Public Class frmEvalSubCateg
         '' Column width
         If GraphicOptions.ExpChartType = False Then
             '' define column width
-            GridView.Columns(0).Width = 2
+            GridView.Columns(0).Width = 5
             GridView.Columns(1).Width = 25
             GridView.Columns(2).Width = 149
             GridView.Columns(3).Width = 90
@@ -655,7 +656,7 @@ Public Class frmEvalSubCateg
             GridView.Columns.Remove(GridView.Columns(3))
         Else
             '' define column width
-            GridView.Columns(0).Width = 2
+            GridView.Columns(0).Width = 5
             GridView.Columns(1).Width = 25
             GridView.Columns(2).Width = 64
             GridView.Columns(3).Width = 85

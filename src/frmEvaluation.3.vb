@@ -373,6 +373,7 @@ Partial Public Class frmEvaluation
         Dim RectLandscapeTable As Rectangle
         Dim TableRect As Rectangle
 
+        SetPrintUnits(e.Graphics)
         'Papiergröße und Ränder definieren
         PaperWidth = prdEvalChart.DefaultPageSettings.PaperSize.Width
         PaperHeight = prdEvalChart.DefaultPageSettings.PaperSize.Height
@@ -392,7 +393,14 @@ Partial Public Class frmEvaluation
         BottomMargin = prdEvalChart.DefaultPageSettings.Margins.Bottom
 
         'Namen zeichnen
-        If rdbDistrIncome.Checked = True Then
+        If EvalName = "Overview" Then
+            Select Case MainOptions.Language
+                Case "Deutsch"
+                    PageName = "Übersicht (" & StartDate & " - " & EndDate & ")"
+                Case Else
+                    PageName = "Overview (" & StartDate & " - " & EndDate & ")"
+            End Select
+        ElseIf rdbDistrIncome.Checked = True Then
             Select Case MainOptions.Language
                 Case "Deutsch"
                     PageName = "Einnahmen (" & StartDate & " - " & EndDate & ")"
@@ -509,7 +517,7 @@ Partial Public Class frmEvaluation
             Print_OverviewTable(e.Graphics, EvalSumInc, EvalSumExpFix, EvalSumExpVar, LegendRectExt, PrintFontNormal)
 
             If rdbOvervTotal.Checked = True Then
-                Print_OverviewShort(e.Graphics, EvalSumInc, EvalSumExpFix, EvalSumExpVar, GraphicOptions.ExpShadow, ChartRectExt, PrintFontNormal)
+                Print_OverviewShort(e.Graphics, EvalSumInc, EvalSumExpFix, EvalSumExpVar, GraphicOptions.OvervShadow, ChartRectExt, PrintFontNormal)
             Else
                 Print_Overview_Long(e.Graphics, GraphicOptions.OvervShadow, TableMonthlyDistrInc, TableMonthlyDistrExpFix, TableMonthlyDistrExpVar, StartDate, EndDate, ChartRectExt, PrintFontNormal)
             End If
@@ -553,18 +561,18 @@ Partial Public Class frmEvaluation
 
         ElseIf EvalName = "Development" Then
             If rdbDistrIncome.Checked = True Then
-                Print_Legend(e.Graphics, Sum_NameInc, Sum_AmountInc, Sum_ShowInc, GraphicOptions.ExpDistrColors, GraphicOptions.ExpShowValues, TableRect, "Development")
+                Print_Legend(e.Graphics, Sum_NameInc, Sum_AmountInc, Sum_ShowInc, GraphicOptions.DevDistrColors, GraphicOptions.ExpShowValues, TableRect, "Development")
                 ' The development chart takes the per-period tables plus the names and show flags,
                 ' so hidden categories are left out of the lines.
                 Print_DevelopmentChart(e.Graphics, TableDevelopmentInc, Sum_NameInc, Sum_ShowInc, ChartRectExt, StartDate, EndDate, PrintFontNormal)
             ElseIf rdbDistrExpFix.Checked = True Then
-                Print_Legend(e.Graphics, Sum_NameExpFix, Sum_AmountExpFix, Sum_ShowExpFix, GraphicOptions.ExpDistrColors, GraphicOptions.ExpShowValues, TableRect, "Development")
+                Print_Legend(e.Graphics, Sum_NameExpFix, Sum_AmountExpFix, Sum_ShowExpFix, GraphicOptions.DevDistrColors, GraphicOptions.ExpShowValues, TableRect, "Development")
                 Print_DevelopmentChart(e.Graphics, TableDevelopmentExpFix, Sum_NameExpFix, Sum_ShowExpFix, ChartRectExt, StartDate, EndDate, PrintFontNormal)
             ElseIf rdbDistrExpVar.Checked = True Then
-                Print_Legend(e.Graphics, Sum_NameExpVar, Sum_AmountExpVar, Sum_ShowExpVar, GraphicOptions.ExpDistrColors, GraphicOptions.ExpShowValues, TableRect, "Development")
+                Print_Legend(e.Graphics, Sum_NameExpVar, Sum_AmountExpVar, Sum_ShowExpVar, GraphicOptions.DevDistrColors, GraphicOptions.ExpShowValues, TableRect, "Development")
                 Print_DevelopmentChart(e.Graphics, TableDevelopmentExpVar, Sum_NameExpVar, Sum_ShowExpVar, ChartRectExt, StartDate, EndDate, PrintFontNormal)
             ElseIf rdbDistrExpAll.Checked = True Then
-                Print_Legend(e.Graphics, Sum_NameExpAll, Sum_AmountExpAll, Sum_ShowExpAll, GraphicOptions.ExpDistrColors, GraphicOptions.ExpShowValues, TableRect, "Development")
+                Print_Legend(e.Graphics, Sum_NameExpAll, Sum_AmountExpAll, Sum_ShowExpAll, GraphicOptions.DevDistrColors, GraphicOptions.ExpShowValues, TableRect, "Development")
                 Print_DevelopmentChart(e.Graphics, TableDevelopmentExpAll, Sum_NameExpAll, Sum_ShowExpAll, ChartRectExt, StartDate, EndDate, PrintFontNormal)
             End If
         End If

@@ -774,6 +774,7 @@ Public Class frmPrintMain
         Dim Tmp As Single = 0 'Temporary variable
         Dim PrintPen As Pen = New Pen(Color.Black) 'Pen used for printing shading of header
         Dim HeadText As String = "" 'Text used for print-out in Head-shading
+        SetPrintUnits(e.Graphics)
 
         'Determine absolute values for printing area
         PrintWidth = pdcPrintMain.DefaultPageSettings.PaperSize.Width
@@ -911,7 +912,7 @@ Public Class frmPrintMain
         End If
 
         'Print 'Total'
-        If chkChartOverview.Checked Then
+        If chkChartOverview.Enabled And chkChartOverview.Checked Then
             If PartPrintFinished_TabSummary And PartPrintFinished_TabTotal And Not PartPrintFinished_GraphOvervTotal Then
                 If Not chkTableSummary.Checked And Not chkTableAllItems.Checked Then
                     ' With no table before it, the chart starts at the top of the page-1 table
@@ -985,7 +986,7 @@ Public Class frmPrintMain
         End If
 
         'Print incomes in percentage piechart
-        If chkChartIncome.Checked And chkChartDistribution.Checked Then
+        If chkChartIncome.Enabled And chkChartIncome.Checked And chkChartDistribution.Checked Then
             If PartPrintFinished_TabSummary And PartPrintFinished_TabTotal And PartPrintFinished_GraphOvervTotal And PartPrintFinished_GraphOvervTotalMonthly And Not PartPrintFinished_GraphIncome Then
                 ' Distribution and development charts print only when Y_Start is within one bold
                 ' line of the page frame top. Each one therefore starts a fresh page, with the
@@ -1026,7 +1027,7 @@ Public Class frmPrintMain
         End If
 
         'Print fixed expenses in percentage piechart
-        If chkChartExpFix.Checked And chkChartDistribution.Checked Then
+        If chkChartExpFix.Enabled And chkChartExpFix.Checked And chkChartDistribution.Checked Then
             If PartPrintFinished_TabSummary And PartPrintFinished_TabTotal And PartPrintFinished_GraphOvervTotal And PartPrintFinished_GraphOvervTotalMonthly And PartPrintFinished_GraphIncome And Not PartPrintFinished_GraphExpFix Then
                 If Y_Start > PrintFrame_TablePageX.Top + PrintLineSpacingNormal_Bold Then 'Not enough space to print a header and graph!
                     Y_Start = PrintFrame_TablePageX.Top
@@ -1059,7 +1060,7 @@ Public Class frmPrintMain
         End If
 
         'Print variable expenses in percentage piechart
-        If chkChartExpVar.Checked And chkChartDistribution.Checked Then
+        If chkChartExpVar.Enabled And chkChartExpVar.Checked And chkChartDistribution.Checked Then
             If PartPrintFinished_TabSummary And PartPrintFinished_TabTotal And PartPrintFinished_GraphOvervTotal And PartPrintFinished_GraphOvervTotalMonthly And PartPrintFinished_GraphIncome And PartPrintFinished_GraphExpFix And Not PartPrintFinished_GraphExpVar Then
                 If Y_Start > PrintFrame_TablePageX.Top + PrintLineSpacingNormal_Bold Then 'Not enough space to print a header and graph!
                     Y_Start = PrintFrame_TablePageX.Top
@@ -1091,7 +1092,7 @@ Public Class frmPrintMain
         End If
 
         'Print all expenses in percentage piechart
-        If chkChartExpAll.Checked And chkChartDistribution.Checked Then
+        If chkChartExpAll.Enabled And chkChartExpAll.Checked And chkChartDistribution.Checked Then
             If PartPrintFinished_TabSummary And PartPrintFinished_TabTotal And PartPrintFinished_GraphOvervTotal And PartPrintFinished_GraphOvervTotalMonthly And PartPrintFinished_GraphIncome And PartPrintFinished_GraphExpFix And PartPrintFinished_GraphExpVar And Not PartPrintFinished_GraphExpAll Then
                 If Y_Start > PrintFrame_TablePageX.Top + PrintLineSpacingNormal_Bold Then 'Not enough space to print a header and graph!
                     Y_Start = PrintFrame_TablePageX.Top
@@ -1123,7 +1124,7 @@ Public Class frmPrintMain
         End If
 
         'Print incomes in development barchart
-        If chkChartIncome.Checked And chkChartDevelopment.Checked Then
+        If chkChartIncome.Enabled And chkChartIncome.Checked And chkChartDevelopment.Checked Then
             If PartPrintFinished_TabSummary And PartPrintFinished_TabTotal And PartPrintFinished_GraphOvervTotal And PartPrintFinished_GraphOvervTotalMonthly And PartPrintFinished_GraphIncome And PartPrintFinished_GraphExpFix And PartPrintFinished_GraphExpVar And PartPrintFinished_GraphExpAll And Not PartPrintFinished_GraphIncomeDev Then
                 If Y_Start > PrintFrame_TablePageX.Top + PrintLineSpacingNormal_Bold Then 'Not enough space to print a header and graph!
                     Y_Start = PrintFrame_TablePageX.Top
@@ -1151,7 +1152,7 @@ Public Class frmPrintMain
         End If
 
         'Print fixed expenses in development barchart
-        If chkChartExpFix.Checked And chkChartDevelopment.Checked Then
+        If chkChartExpFix.Enabled And chkChartExpFix.Checked And chkChartDevelopment.Checked Then
             If PartPrintFinished_TabSummary And PartPrintFinished_TabTotal And PartPrintFinished_GraphOvervTotal And PartPrintFinished_GraphOvervTotalMonthly And PartPrintFinished_GraphIncome And PartPrintFinished_GraphExpFix And PartPrintFinished_GraphExpVar And PartPrintFinished_GraphExpAll And PartPrintFinished_GraphIncomeDev And Not PartPrintFinished_GraphExpFixDev Then
                 If Y_Start > PrintFrame_TablePageX.Top + PrintLineSpacingNormal_Bold Then 'Not enough space to print a header and graph!
                     Y_Start = PrintFrame_TablePageX.Top
@@ -1179,7 +1180,7 @@ Public Class frmPrintMain
         End If
 
         'Print variable expenses in development barchart
-        If chkChartExpVar.Checked And chkChartDevelopment.Checked Then
+        If chkChartExpVar.Enabled And chkChartExpVar.Checked And chkChartDevelopment.Checked Then
             If PartPrintFinished_TabSummary And PartPrintFinished_TabTotal And PartPrintFinished_GraphOvervTotal And PartPrintFinished_GraphOvervTotalMonthly And PartPrintFinished_GraphIncome And PartPrintFinished_GraphExpFix And PartPrintFinished_GraphExpVar And PartPrintFinished_GraphExpAll And PartPrintFinished_GraphIncomeDev And PartPrintFinished_GraphExpFixDev And Not PartPrintFinished_GraphExpVarDev Then
                 If Y_Start > PrintFrame_TablePageX.Top + PrintLineSpacingNormal_Bold Then 'Not enough space to print a header and graph!
                     Y_Start = PrintFrame_TablePageX.Top
@@ -1207,7 +1208,7 @@ Public Class frmPrintMain
         End If
 
         'Print all expenses in development barchart
-        If chkChartExpAll.Checked And chkChartDevelopment.Checked Then
+        If chkChartExpAll.Enabled And chkChartExpAll.Checked And chkChartDevelopment.Checked Then
             If PartPrintFinished_TabSummary And PartPrintFinished_TabTotal And PartPrintFinished_GraphOvervTotal And PartPrintFinished_GraphOvervTotalMonthly And PartPrintFinished_GraphIncome And PartPrintFinished_GraphExpFix And PartPrintFinished_GraphExpVar And PartPrintFinished_GraphExpAll And PartPrintFinished_GraphIncomeDev And PartPrintFinished_GraphExpFixDev And PartPrintFinished_GraphExpVarDev And Not PartPrintFinished_GraphExpAllDev Then
                 If Y_Start > PrintFrame_TablePageX.Top + PrintLineSpacingNormal_Bold Then 'Not enough space to print a header and graph!
                     Y_Start = PrintFrame_TablePageX.Top

@@ -931,4 +931,15 @@ Module mdlPrintFunctions
         Y_Start = RectHead.Bottom
     End Sub
 
+    ''' <summary>
+    ''' Mono's printer Graphics places text in points and sizes it for 96 dpi, while shapes follow
+    ''' PageUnit Display (1/100 inch). Drawing in points scaled by 0.72 puts both where .NET does.
+    ''' </summary>
+    Public Sub SetPrintUnits(ByVal Graphic As Graphics)
+        If Type.GetType("Mono.Runtime") IsNot Nothing And Graphic.DpiX > 96 Then
+            Graphic.PageUnit = GraphicsUnit.Point
+            Graphic.Transform = New Drawing2D.Matrix(0.72, 0, 0, 0.72, 0, 0)
+        End If
+    End Sub
+
 End Module
