@@ -134,6 +134,28 @@ Public Class PrintTests
     End Sub
 
     <Fact>
+    Public Sub OverviewPrintout_TakesNeitherTheDistributionTitleNorItsShadow()
+        TestHome.Fresh()
+        Dim Main As frmMain = TestHome.StartMain()
+        Dim Shadow As Boolean = GraphicOptions.ExpShadow
+        Try
+            Add(Main, Main.rdbExpVar, Today, "Groceries", "Shop", "300")
+            Dim Eval As frmEvaluation = OpenEvaluation(Main.btnOverView)
+            Dim Pages As New List(Of Bitmap)
+            Eval.rdbDistrIncome.Checked = True
+            PrintPages(Eval, "prdEvalChart_PrintPage", Eval.prdEvalChart, Pages)
+            Eval.rdbDistrExpFix.Checked = True
+            GraphicOptions.ExpShadow = Not Shadow
+            PrintPages(Eval, "prdEvalChart_PrintPage", Eval.prdEvalChart, Pages)
+            Eval.Close()
+            Assert.True(Same(Pages(0), Pages(1)))
+        Finally
+            GraphicOptions.ExpShadow = Shadow
+            Main.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SubCategoryChart_PrintsOnePage_WithTheSubCategoriesOfThePeriod()
         TestHome.Fresh()
         Dim Main As frmMain = TestHome.StartMain()
