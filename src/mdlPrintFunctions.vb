@@ -934,6 +934,7 @@ Module mdlPrintFunctions
     ''' <summary>
     ''' Mono's printer Graphics places text in points and sizes it for 96 dpi, while shapes follow
     ''' PageUnit Display (1/100 inch). Drawing in points scaled by 0.72 puts both where .NET does.
+    ''' Mono hands every page the same Graphics, so the transform is set, not added to.
     ''' </summary>
     Public Sub SetPrintUnits(ByVal Graphic As Graphics)
         If Type.GetType("Mono.Runtime") IsNot Nothing And Graphic.DpiX > 96 Then
