@@ -36,6 +36,8 @@ Partial Public Class frmMain
         Categ_ReadIn(CategExpVar, HomePath & "KategAusVar.hb")
         HBData_Read(HomePath)
         rdbIncome.Select()
+        ' .NET checks the radio button when it gets the focus as the form is shown; Mono does not.
+        rdbIncome.Checked = True
         ' The saved time frame must be a valid index of cmbShow, or the ComboBox throws
         ' ArgumentOutOfRangeException.
         cmbShow.SelectedIndex = CInt(MainOptions.SelTimeFrame)

@@ -485,6 +485,26 @@ Partial Public Class frmMain
 
     End Sub
 
+    ''' <summary>
+    ''' Mono's grid removes the selected rows on the Del key without raising UserDeletingRow and
+    ''' UserDeletedRow, so the key takes here the path that .NET gives it.
+    ''' </summary>
+    Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
+        If keyData = Keys.Delete And dgvIncome.Focused Then
+            dgvIncome_UserDeletingRow(dgvIncome, Nothing)
+            dgvIncome_UserDeletedRow(dgvIncome, Nothing)
+        ElseIf keyData = Keys.Delete And dgvExpFix.Focused Then
+            dgvExpFix_UserDeletingRow(dgvExpFix, Nothing)
+            dgvExpFix_UserDeletedRow(dgvExpFix, Nothing)
+        ElseIf keyData = Keys.Delete And dgvExpVar.Focused Then
+            dgvExpVar_UserDeletingRow(dgvExpVar, Nothing)
+            dgvExpVar_UserDeletedRow(dgvExpVar, Nothing)
+        Else
+            Return MyBase.ProcessCmdKey(msg, keyData)
+        End If
+        Return True
+    End Function
+
     Private Sub dgvExpVar_DoubleClick(sender As Object, e As EventArgs) Handles dgvExpVar.DoubleClick
         btnExpVarEdit_Click(sender, e)
     End Sub

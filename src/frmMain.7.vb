@@ -199,6 +199,9 @@ Partial Public Class frmMain
         Transfer_Table_To_TableView(Table, TableView, MainStartDate, MainEndDate, True)
 
         '   Show the gridview with the tableView 
+        ' Mono binds a grid again when its handle is created (a tab page shown the first time) and
+        ' so drops the column settings below; creating the handle first keeps them, as on .NET.
+        If Not GridView.IsHandleCreated Then GridView.Handle.ToString()
         GridView.DataSource = TableView
 
         '   Hide the ID-Column of the 2D-Field

@@ -9,6 +9,8 @@ Partial Public Class frmMain
         Dim MaxDate As DateTime
         Dim tmpGraphics As Drawing.Graphics
         Dim SepPosition As Integer
+        ' Mono clears the grids' selection while the closed form is disposed, after the labels.
+        If Disposing Then Exit Sub
         ' The Graphics of lblTabIncSummary is only used to measure text width with LabelRem's
         ' font, whichever label is passed in.
         tmpGraphics = lblTabIncSummary.CreateGraphics

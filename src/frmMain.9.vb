@@ -95,6 +95,7 @@ Partial Public Class frmMain
         ' The reward-points tab exists only when there are four tabs. Without it, the view is
         ' built but not bound.
         If tabTableMain.TabCount = 4 Then 'Only show table if tab exists
+            If Not dgvRewPoints.IsHandleCreated Then dgvRewPoints.Handle.ToString() ' Mono: see Show_Table
             dgvRewPoints.DataSource = TableRewPointsView
             dgvRewPoints.Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             dgvRewPoints.Columns(2).DefaultCellStyle.ForeColor = Color.Blue
