@@ -165,6 +165,7 @@ Public Class MainWindowTests
     Public Sub Search_FindsTheNextRowAcrossAllFourTabs()
         TestHome.Fresh()
         Dim Main As frmMain = TestHome.StartMain()
+        Dim ShowRewardPoints As Boolean = MainOptions.ShowRewardPoints
         Try
             AddEntry(Main, Main.rdbIncome, "Gift", "1")
             AddEntry(Main, Main.rdbExpFix, "Gift box", "2")
@@ -184,9 +185,11 @@ Public Class MainWindowTests
                 Hits.Add(Main.tabTableMain.SelectedTab.Name & ":" & CStr(Grid.SelectedRows(0).Cells(If(Grid Is Main.dgvRewPoints, 0, 1)).Value))
             Next
             Assert.Equal({"tabIncome:Gift", "tabExpFix:Gift box", "tabRewPoints:Gift card"}, Hits.ToArray())
-            Assert.Equal(3, Main.dgvRewPoints.ColumnCount)
+            ' The reward grid, first shown by the search, keeps its link column blue.
+            Assert.Equal(Color.Blue, Main.dgvRewPoints.Columns(2).DefaultCellStyle.ForeColor)
         Finally
             Main.Close()
+            MainOptions.ShowRewardPoints = ShowRewardPoints
         End Try
     End Sub
 
@@ -234,14 +237,16 @@ Public Class MainWindowTests
             Main.cmbShow.SelectedIndex = 2
             Dim MonthStart As Date = Main.MainStartDate
             Dim MonthEnd As Date = Main.MainEndDate
+            Dim Given As Date
             TestHome.OnDialog(Sub(f)
                                   Dim Dialog As frmStartEndDate = DirectCast(f, frmStartEndDate)
-                                  Assert.Equal(MonthStart, Dialog.dtpStartDate.Value.Date)
+                                  Given = Dialog.dtpStartDate.Value.Date
                                   Dialog.dtpStartDate.Value = Date.Today.AddDays(-500)
                                   Dialog.dtpEndDate.Value = Date.Today.AddDays(-300)
                                   TestHome.Click(f, "OK")
                               End Sub)
             Main.cmbShow.SelectedIndex = 5
+            Assert.Equal(MonthStart, Given)
             Assert.Equal(Date.Today.AddDays(-500), Main.MainStartDate)
             Assert.Equal(Date.Today.AddDays(-300), Main.MainEndDate)
             Assert.Equal({"Old"}, Main.dgvExpVar.Rows.Cast(Of DataGridViewRow)().Select(Function(R) CStr(R.Cells(1).Value)).ToArray())
