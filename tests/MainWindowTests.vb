@@ -305,7 +305,7 @@ Public Class MainWindowTests
                               End Sub)
             Main.tabMenuMain.SelectedTab = Main.tabMenuHelp
             Main.btnInfo.PerformClick()
-            Assert.Equal("Household Accounting Book|Version " & GetType(frmInfo).Assembly.GetName().Version.ToString() & "|Copyright © 2021,  TorviRo", Shown)
+            Assert.Equal("Household Accounting Book|Version " & GetType(frmInfo).Assembly.GetName().Version.ToString(3) & "|Copyright © 2021,  TorviRo", Shown)
         Finally
             Main.Close()
         End Try
