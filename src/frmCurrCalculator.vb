@@ -64,7 +64,7 @@ Public Class frmCurrCalculator
             Kontr_TextBox_Zahl(Text, Pos)
 
             txtInput.Text = Text
-            txtInput.SelectionStart = Pos
+            txtInput.SelectionStart = Math.Max(Pos, 0)
         End If
     End Sub
 
@@ -93,7 +93,7 @@ Public Class frmCurrCalculator
             Kontr_TextBox_Zahl(Text, Pos)
 
             txtOutPut.Text = Text
-            txtOutPut.SelectionStart = Pos
+            txtOutPut.SelectionStart = Math.Max(Pos, 0)
         End If
     End Sub
 

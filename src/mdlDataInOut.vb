@@ -758,7 +758,7 @@ Module mdlDataInOut
             'Read lines from the Xml-object
             Dim Node As XNode = XNode.ReadFrom(MyXmlReader)
 
-            Dim XmlLines() As String = Split(Node.ToString, vbCr)
+            Dim XmlLines() As String = Split(Node.ToString, vbLf)
             Dim StartPosCurrency As Integer = -1, StartPosRate As Integer = -1
             Dim StartPostemp As Integer = -1
             Dim ReadText As String = ""
