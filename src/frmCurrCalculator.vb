@@ -16,6 +16,7 @@ Public Class frmCurrCalculator
             Me.Location = New Point(240, 240)
         End If
 
+        Enabled = False ' no box takes focus while loading, as on .NET (Mono gives it before Shown)
         cmbInput.Items.Clear()
         cmbOutPut.Items.Clear()
 
@@ -33,6 +34,7 @@ Public Class frmCurrCalculator
 
         txtInput.Text = "0.00"
         txtOutPut.Text = "0.00"
+        Enabled = True
 
     End Sub
 
@@ -64,7 +66,7 @@ Public Class frmCurrCalculator
             Kontr_TextBox_Zahl(Text, Pos)
 
             txtInput.Text = Text
-            txtInput.SelectionStart = Math.Max(Pos, 0)
+            txtInput.SelectionStart = Pos
         End If
     End Sub
 
@@ -93,7 +95,7 @@ Public Class frmCurrCalculator
             Kontr_TextBox_Zahl(Text, Pos)
 
             txtOutPut.Text = Text
-            txtOutPut.SelectionStart = Math.Max(Pos, 0)
+            txtOutPut.SelectionStart = Pos
         End If
     End Sub
 

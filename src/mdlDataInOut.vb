@@ -798,7 +798,7 @@ Module mdlDataInOut
                                     ReadText &= XmlLines(i).Substring(StartPostemp, 1)
                                     StartPostemp += 1
                                 Loop
-                                TempCurr(UBound(TempCurr)).Factor = CDbl(ReadText)
+                                TempCurr(UBound(TempCurr)).Factor = Val(ReadText)
                                 Exit Do
                             End If
                             StartPostemp += 1

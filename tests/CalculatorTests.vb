@@ -120,7 +120,7 @@ Public Class CalculatorTests
     End Sub
 
     <Fact>
-    Public Sub ReadInCurrencies_FromFeed_SavedAtClose_KeptWithoutFeed_DefaultFollows()
+    Public Sub ReadInCurrencies_FromFeed_SavedAtClose_AnyCulture_KeptWithoutFeed_DefaultFollows()
         Dim Folder As String = TestHome.Fresh()
         Dim Feed As Process = StartFeed()
         Dim Saved As Opt = MainOptions
@@ -147,6 +147,16 @@ Public Class CalculatorTests
             MainOptions.CurrentExchRate = True
             ReadIn_Currencies()
             Assert.Equal(1.25 / 0.8, MainOptions.DefCurr.Factor, 6)
+
+            ' The feed writes its rates with a point whatever the culture.
+            Dim Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            Try
+                ReadIn_Currencies()
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = Culture
+            End Try
+            Assert.Equal(1.25, Rate("EUR").Factor, 6)
 
             ' Without the feed the stored rates stay, dates included.
             Feed.Kill()
