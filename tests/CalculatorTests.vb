@@ -4,9 +4,21 @@ Imports System.Reflection
 
 ''' <summary>
 ''' The calculator, the currency calculator and the daily exchange rates, read from the
-''' stand-in feed in stubs/ecb through a local http.server used as web proxy.
+''' stand-in feed in stubs/ecb through a local http.server used as web proxy. Every test goes
+''' through it, since each start of the main window asks for the feed.
 ''' </summary>
 Public Class CalculatorTests
+    Implements IDisposable
+
+    Private ReadOnly OldProxy As IWebProxy = WebRequest.DefaultWebProxy
+    Private ReadOnly Feed As Process = StartFeed()
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        WebRequest.DefaultWebProxy = OldProxy
+        If Not Feed.HasExited Then Feed.Kill()
+        Feed.WaitForExit()
+        Feed.Dispose()
+    End Sub
 
     <Fact>
     Public Sub Calculator_OneWindow_ComputesKeysAndButtons()
@@ -91,7 +103,6 @@ Public Class CalculatorTests
     <Fact>
     Public Sub CurrCalculator_ConvertsWithFeedRates_BothWays()
         Dim Folder As String = TestHome.Fresh()
-        Dim Feed As Process = StartFeed()
         Dim Main As frmMain = Nothing
         Try
             Main = TestHome.StartMain()
@@ -115,38 +126,25 @@ Public Class CalculatorTests
             Assert.True(Main.btnCurrCalc.Enabled)
         Finally
             CloseAll()
-            StopFeed(Feed)
         End Try
     End Sub
 
     <Fact>
-    Public Sub ReadInCurrencies_FromFeed_SavedAtClose_AnyCulture_KeptWithoutFeed_DefaultFollows()
+    Public Sub ReadInCurrencies_AtStart_FromFeed_SavedAtClose_AnyCulture()
         Dim Folder As String = TestHome.Fresh()
-        Dim Feed As Process = StartFeed()
-        Dim Saved As Opt = MainOptions
-        Dim Main As frmMain = Nothing
         Try
             ' The start reads the feed: its currencies only, as factors to the base currency.
-            Main = TestHome.StartMain()
-            Dim Base As String = MainOptions.BaseCurr.Name
-            Assert.Equal("USD", Base)
+            Dim Main As frmMain = TestHome.StartMain()
+            Assert.Equal("USD", MainOptions.BaseCurr.Name)
             Assert.Equal(31, Currencies.Length)
             Assert.DoesNotContain(Currencies, Function(c) c.Name = "HRK")
             Assert.Equal(1.25, Rate("EUR").Factor, 6)
             Assert.Equal(1.25 / 150, Rate("JPY").Factor, 9)
             Assert.Equal(Today, Rate("GBP").CurrencyDate)
             Main.Close()
-            Main = Nothing
             Dim Lines() As String = File.ReadAllLines(Path.Combine(Folder, "Currencies.csv"))
             Assert.Contains("EUR;1.25;" & CStr(Today), Lines)
             Assert.Equal(31, Lines.Length)
-
-            ' With "current exchange rate" on, the default currency's factor follows the feed.
-            MainOptions.DefCurr.Name = "GBP"
-            MainOptions.DefCurr.Factor = 1
-            MainOptions.CurrentExchRate = True
-            ReadIn_Currencies()
-            Assert.Equal(1.25 / 0.8, MainOptions.DefCurr.Factor, 6)
 
             ' The feed writes its rates with a point whatever the culture.
             Dim Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
@@ -157,6 +155,27 @@ Public Class CalculatorTests
                 Threading.Thread.CurrentThread.CurrentCulture = Culture
             End Try
             Assert.Equal(1.25, Rate("EUR").Factor, 6)
+        Finally
+            CloseAll()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Apart from the test above: the program never closes the feed's response, so each read
+    ''' holds one of the two connections allowed to the proxy, and a third read waits 100 s.
+    ''' </summary>
+    <Fact>
+    Public Sub ReadInCurrencies_DefaultFollowsFeed_KeptWithoutFeed()
+        Dim Folder As String = TestHome.Fresh()
+        Dim Saved As Opt = MainOptions
+        Try
+            ' With "current exchange rate" on, the default currency's factor follows the feed.
+            MainOptions.BaseCurr.Name = "USD"
+            MainOptions.DefCurr.Name = "GBP"
+            MainOptions.DefCurr.Factor = 1
+            MainOptions.CurrentExchRate = True
+            ReadIn_Currencies()
+            Assert.Equal(1.25 / 0.8, MainOptions.DefCurr.Factor, 6)
 
             ' Without the feed the stored rates stay, dates included.
             Feed.Kill()
@@ -168,9 +187,7 @@ Public Class CalculatorTests
             Assert.Equal(#1/2/2025#, Rate("EUR").CurrencyDate)
             Assert.Equal(2.0, MainOptions.DefCurr.Factor)
         Finally
-            CloseAll()
             MainOptions = Saved
-            StopFeed(Feed)
         End Try
     End Sub
 
@@ -195,8 +212,6 @@ Public Class CalculatorTests
     Private Shared Sub Enter(Conv As frmCurrCalculator, HandlerName As String)
         GetType(frmCurrCalculator).GetMethod(HandlerName, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Conv, {Conv, New KeyPressEventArgs(ChrW(13))})
     End Sub
-
-    Private Shared OldProxy As IWebProxy
 
     ''' <summary>
     ''' Serves stubs/ecb with python3's http.server on a free 127.0.0.1 port and makes it the web
@@ -223,15 +238,7 @@ Public Class CalculatorTests
                 Threading.Thread.Sleep(100)
             End Try
         Next
-        OldProxy = WebRequest.DefaultWebProxy
         WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & Port)
         Return Server
     End Function
-
-    Private Shared Sub StopFeed(Server As Process)
-        WebRequest.DefaultWebProxy = OldProxy
-        If Not Server.HasExited Then Server.Kill()
-        Server.WaitForExit()
-        Server.Dispose()
-    End Sub
 End Class
