@@ -16,6 +16,7 @@ Public Class frmCurrCalculator
             Me.Location = New Point(240, 240)
         End If
 
+        Enabled = False ' no box takes focus while loading, as on .NET (Mono gives it before Shown)
         cmbInput.Items.Clear()
         cmbOutPut.Items.Clear()
 
@@ -33,6 +34,7 @@ Public Class frmCurrCalculator
 
         txtInput.Text = "0.00"
         txtOutPut.Text = "0.00"
+        Enabled = True
 
     End Sub
 

@@ -758,7 +758,7 @@ Module mdlDataInOut
             'Read lines from the Xml-object
             Dim Node As XNode = XNode.ReadFrom(MyXmlReader)
 
-            Dim XmlLines() As String = Split(Node.ToString, vbCr)
+            Dim XmlLines() As String = Split(Node.ToString, vbLf)
             Dim StartPosCurrency As Integer = -1, StartPosRate As Integer = -1
             Dim StartPostemp As Integer = -1
             Dim ReadText As String = ""
@@ -798,7 +798,7 @@ Module mdlDataInOut
                                     ReadText &= XmlLines(i).Substring(StartPostemp, 1)
                                     StartPostemp += 1
                                 Loop
-                                TempCurr(UBound(TempCurr)).Factor = CDbl(ReadText)
+                                TempCurr(UBound(TempCurr)).Factor = Val(ReadText)
                                 Exit Do
                             End If
                             StartPostemp += 1
