@@ -10,6 +10,7 @@ PORT=$(python3 -c 'import socket; s=socket.socket(); s.bind(("127.0.0.1", 0)); p
 ( python3 -m http.server --bind 127.0.0.1 "$PORT" --directory stubs/ecb & S=$!
   while kill -0 $$ 2>/dev/null; do sleep 1; done; kill $S ) >/dev/null 2>&1 &
 export http_proxy=http://127.0.0.1:$PORT
+export PATH="$PWD/stubs/urls:$PATH"  # browser stand-in, see README.md
 if [ -z "${DISPLAY:-}" ]; then
     exec xvfb-run -a -s "-screen 0 1400x900x24" mono src/bin/Debug/net48/HouseholdAccountingBook.exe
 fi
