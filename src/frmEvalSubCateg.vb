@@ -646,7 +646,7 @@ Public Class frmEvalSubCateg
         '' Column width
         If GraphicOptions.ExpChartType = False Then
             '' define column width
-            GridView.Columns(0).Width = 2
+            GridView.Columns(0).Width = 5
             GridView.Columns(1).Width = 25
             GridView.Columns(2).Width = 149
             GridView.Columns(3).Width = 90
@@ -655,7 +655,7 @@ Public Class frmEvalSubCateg
             GridView.Columns.Remove(GridView.Columns(3))
         Else
             '' define column width
-            GridView.Columns(0).Width = 2
+            GridView.Columns(0).Width = 5
             GridView.Columns(1).Width = 25
             GridView.Columns(2).Width = 64
             GridView.Columns(3).Width = 85

@@ -14,7 +14,7 @@ Partial Public Class frmEvaluation
 
         'Nur ausführen, wenn Auswertung als Monatsübersicht gezeigt wird
         If ((EvalName = "Overview" And rdbOvervMonthly.Checked) Or EvalName = "Expenses" Or EvalName = "Development") Then
-            If GraphicOptions.OvervShowValues = True Then
+            If IIf(EvalName = "Overview", GraphicOptions.OvervShowValues, GraphicOptions.ExpShowValues) = True Then
                 Pos.X = e.X
                 Pos.Y = e.Y
 
@@ -158,9 +158,9 @@ Partial Public Class frmEvaluation
                 Else
                     ' i only advances after odd rows, so two grid rows share one colour slot.
                     ' Example: selecting row 5 passes rows 1 and 3, so i is 2. After the upper
-                    ' bound of ExpDistrColors it wraps to 0.
+                    ' bound of the current palette it wraps to 0.
                     If Rowindex Mod 2 <> 0 Then
-                        If i >= UBound(GraphicOptions.ExpDistrColors) Then
+                        If i >= UBound(IIf(EvalName = "Development", GraphicOptions.DevDistrColors, GraphicOptions.ExpDistrColors)) Then
                             i = 0
                         Else
                             i += 1

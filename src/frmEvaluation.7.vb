@@ -355,11 +355,6 @@ Partial Public Class frmEvaluation
         End Select
     End Sub
 
-    Private Sub picEval_DoubleClick(sender As Object, e As EventArgs) Handles picEval.DoubleClick
-
-
-    End Sub
-
     Public Sub Basic_Settings_Evaluation()
 
         SetLanguageEvaluation()

@@ -519,14 +519,14 @@ Partial Public Class frmEvaluation
             GridView.Columns(4).ReadOnly = True
             ' ExpChartType False is the bar layout, where the total column is hidden.
             If Not mdlDataInOut.GraphicOptions.ExpChartType Then
-                GridView.Columns(0).Width = 2
+                GridView.Columns(0).Width = 5
                 GridView.Columns(1).Width = 25
                 GridView.Columns(2).Width = 149
                 GridView.Columns(3).Width = 90
                 GridView.Columns(4).Width = 50
                 GridView.Columns(3).Visible = False
             Else
-                GridView.Columns(0).Width = 2
+                GridView.Columns(0).Width = 5
                 GridView.Columns(1).Width = 25
                 GridView.Columns(2).Width = 64
                 GridView.Columns(3).Width = 85
@@ -538,7 +538,7 @@ Partial Public Class frmEvaluation
             GridView.Columns(2).ReadOnly = True
             GridView.Columns(3).ReadOnly = True
             GridView.Columns(4).ReadOnly = True
-            GridView.Columns(0).Width = 2
+            GridView.Columns(0).Width = 5
             GridView.Columns(1).Width = 25
             GridView.Columns(2).Width = 110
             GridView.Columns(3).Width = 85
