@@ -120,6 +120,7 @@ Partial Class frmEvalSubCateg
         Me.lblShowValue.Location = New System.Drawing.Point(367, 274)
         Me.lblShowValue.Name = "lblShowValue"
         Me.lblShowValue.Padding = New System.Windows.Forms.Padding(5)
+        Me.lblShowValue.UseCompatibleTextRendering = True
         Me.lblShowValue.Size = New System.Drawing.Size(46, 25)
         Me.lblShowValue.TabIndex = 4
         Me.lblShowValue.Text = "Value"

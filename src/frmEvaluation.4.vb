@@ -386,6 +386,9 @@ Partial Public Class frmEvaluation
 
         'I need g - Grafic handle
         Dim g As Graphics = Nothing
+        ' Under Mono the expose events of a closed dialog or a moved label come late; handled
+        ' here first, they no longer wipe the chart drawn below.
+        Application.DoEvents()
 
         If EvalName = "Overview" Then
             picEval.BackColor = GraphicOptions.OvervBackgroundCol

@@ -329,6 +329,7 @@ Partial Class frmEvaluation
         Me.lblShowValue.Margin = New System.Windows.Forms.Padding(5)
         Me.lblShowValue.Name = "lblShowValue"
         Me.lblShowValue.Padding = New System.Windows.Forms.Padding(5)
+        Me.lblShowValue.UseCompatibleTextRendering = True
         Me.lblShowValue.Size = New System.Drawing.Size(46, 25)
         Me.lblShowValue.TabIndex = 18
         Me.lblShowValue.Text = "Value"
