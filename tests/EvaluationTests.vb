@@ -356,4 +356,91 @@ Public Class EvaluationTests
             Finish(Main, Saved)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub EvaluationData_SumsPerCategoryAndMonth_KeepsShowFlags_AndMarksUnknownCurrencies()
+        TestHome.Fresh()
+        Dim Main As frmMain = TestHome.StartMain()
+        Try
+            Dim Table As DataTable = TableExpVar.Clone()
+            Table.Rows.Add(1, "Groceries", "Market", "", New Date(2026, 9, 30), 5, "USD")
+            Table.Rows.Add(2, "Groceries", "Market", "", New Date(2026, 10, 1), 100, "USD")
+            Table.Rows.Add(3, "Groceries", "Bakery", "", New Date(2026, 10, 20), 50, "USD")
+            Table.Rows.Add(4, "Misc", "Cinema", "", New Date(2026, 11, 2), 30, "USD")
+            Table.Rows.Add(5, "Groceries", "Market", "", New Date(2026, 11, 30), 20, "USD")
+            Table.Rows.Add(6, "Misc", "Cinema", "", New Date(2026, 12, 1), 999, "USD")
+            Dim View As DataTable = Nothing, Monthly As DataTable = Nothing, Sum As Double, Total As New Label
+            Dim Names() As String = Nothing, Amounts() As Double = Nothing, Show() As Boolean = Nothing
+            Dim Run = Sub() Update_Evaluation_Data(Table, View, Monthly, Sum, Total, Names, Amounts, Show, New Date(2026, 10, 1), New Date(2026, 11, 30))
+            Run()
+            Assert.Equal(4, View.Rows.Count)
+            Assert.Equal("10/2026=150, 11/2026=50", String.Join(", ", Monthly.Rows.Cast(Of DataRow).Select(Function(r) r(0) & "/" & r(1) & "=" & r(2))))
+            Assert.Equal({"Groceries", "Misc"}, Names)
+            Assert.Equal({170.0, 30.0}, Amounts)
+            Assert.Equal({True, True}, Show)
+            Assert.Equal("200.00", Total.Text)
+
+            ' The same categories keep the user's choice; a new category shows all again.
+            Show(1) = False
+            Run()
+            Assert.Equal({True, False}, Show)
+            Table.Rows.Add(7, "Rent", "Flat", "", New Date(2026, 11, 3), 1, "USD")
+            Run()
+            Assert.Equal({True, True, True}, Show)
+
+            ' An amount in a currency the book does not know makes its month and the total an error.
+            Table.Rows.Add(8, "Misc", "Cinema", "", New Date(2026, 11, 4), 7, "XYZ")
+            Run()
+            Assert.Equal(-1.0, Monthly.Rows(1)(2))
+            Assert.Equal(150.0, Monthly.Rows(0)(2))
+            Assert.Equal("Error", Total.Text)
+        Finally
+            Main.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DevelopmentData_SumsPerCategoryByDay_Week_OrMonth()
+        TestHome.Fresh()
+        Dim Main As frmMain = TestHome.StartMain()
+        Try
+            Dim View As DataTable = TableExpVar.Clone()
+            View.Rows.Add(1, "Groceries", "Market", "", New Date(2026, 10, 5), 100, "USD")
+            View.Rows.Add(2, "Groceries", "Bakery", "", New Date(2026, 10, 5), 50, "USD")
+            View.Rows.Add(3, "Misc", "Cinema", "", New Date(2026, 10, 6), 30, "USD")
+            View.Rows.Add(4, "Groceries", "Market", "", New Date(2026, 11, 30), 20, "USD")
+            Dim Names() As String = {"Groceries", "Misc"}
+            Dim Series() As DataTable = Nothing
+            Dim Points = Function(i As Integer) String.Join(" ", Series(i).Rows.Cast(Of DataRow).Where(Function(r) r(1) <> "0").Select(Function(r) r(0) & ":" & r(1)))
+
+            ' 31 days: one point a day, labelled day-weekday (5 October 2026 is a Monday).
+            Update_Development_Data(View, Series, Names, New Date(2026, 10, 1), New Date(2026, 10, 31))
+            Assert.Equal(31, Series(0).Rows.Count)
+            Assert.Equal("1-4", Series(0).Rows(0)(0))
+            Assert.Equal("5-1:150", Points(0))
+            Assert.Equal("6-2:30", Points(1))
+
+            ' 61 days: weeks from Monday to Sunday, the first one ending on the first Sunday.
+            Update_Development_Data(View, Series, Names, New Date(2026, 10, 1), New Date(2026, 11, 30))
+            Assert.Equal("W 41:150 W 49:20", Points(0))
+            Assert.Equal(10, Series(0).Rows.Count)
+
+            ' A year: one point a month; an unknown currency makes its month -1.
+            View.Rows.Add(5, "Misc", "Cinema", "", New Date(2026, 12, 24), 9, "XYZ")
+            Update_Development_Data(View, Series, Names, New Date(2026, 1, 1), New Date(2026, 12, 31))
+            Assert.Equal(12, Series(0).Rows.Count)
+            Assert.Equal("10:150 11:20", Points(0))
+            Assert.Equal("10:30 12:-1", Points(1))
+        Finally
+            Main.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ScaleMax_RoundsUpToTheNextScaleStep()
+        Dim Steps As New Dictionary(Of Single, Single) From {{0.5F, 1}, {1, 1}, {2.5F, 3}, {5, 5}, {5.01F, 10}, {12, 15}, {74, 75}, {120, 150}, {2120, 3000}, {7500, 7500}, {9999, 10000}, {12345, 12345}, {0, 0}}
+        For Each Pair In Steps
+            Assert.Equal(Pair.Value, Determine_ScaleMax(Pair.Key))
+        Next
+    End Sub
 End Class
