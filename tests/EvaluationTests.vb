@@ -132,7 +132,7 @@ Public Class EvaluationTests
             ' The evaluation's own period list: the whole year, drawn month by month.
             Eval.cmbShow.SelectedIndex = 3
             Assert.Equal("8420.00", Eval.lblOvervIncValue.Text)
-            Assert.Equal(New Date(2026, 12, 31), FormMain.MainEndDate)
+            Assert.Equal(New Date(2026, 1, 1), FormMain.MainStartDate)
             Eval.rdbOvervMonthly.Checked = True
             Dim Monthly As Bitmap = Capture(Eval.picEval)
             Assert.Equal(0, Pixels(Monthly, GraphicOptions.OvervColumnCol_4))
@@ -203,10 +203,19 @@ Public Class EvaluationTests
                                   Opened = SubCateg.CategName & ": " & LegendNames(SubCateg.dgvLegend) & " / " & SubCateg.lblTotal.Text
                                   Dim Shot As Bitmap = Capture(SubCateg.picEvalSubCateg)
                                   Opened &= " / " & (Pixels(Shot, GraphicOptions.ExpDistrColors(0)) > 50 And Pixels(Shot, GraphicOptions.ExpDistrColors(1)) > 10)
+                                  ' Its own legend changes a colour.
+                                  SubCateg.dgvLegend.Rows(3).Selected = True
+                                  TestHome.OnDialog(Sub(d)
+                                                        SubCateg.cdlEvalSubCateg.Color = Color.Navy
+                                                        d.Close()
+                                                    End Sub)
+                                  SubCateg.cmnChangeColor.PerformClick()
+                                  Opened &= " / " & (Pixels(Capture(SubCateg.picEvalSubCateg), Color.Navy) > 10)
                                   f.Close()
                               End Sub)
             Mouse(Eval, "picEval_DoubleClick", Groceries)
-            Assert.Matches("^Groceries: Market=360.00 USD, Bakery=50.00 USD / .*410.00.* / True$", Opened)
+            Assert.Matches("^Groceries: Market=360.00 USD, Bakery=50.00 USD / .*410.00.* / True / True$", Opened)
+            Assert.Equal(Color.Navy.ToArgb(), GraphicOptions.ExpDistrColors(1).ToArgb())
 
             TestHome.OnDialog(Sub(f)
                                   Opened = f.GetType().Name
@@ -311,6 +320,9 @@ Public Class EvaluationTests
             Dim Shot As Bitmap = Capture(Eval.picEval)
             Assert.True(Pixels(Shot, Color.Beige) > 1000)
             Assert.Equal(0, Pixels(Shot, Color.Gray))
+            ' Unlinked, the evaluation's period leaves the main window's alone.
+            Eval.cmbShow.SelectedIndex = 3
+            Assert.Equal(New Date(2026, 12, 1), FormMain.MainStartDate)
 
             TestHome.OnDialog(Sub(f)
                                   DirectCast(f, frmEvalOptions).chkOvervShadow.Checked = True
