@@ -200,6 +200,7 @@ Public Class EvaluationTests
             Dim Opened As String = ""
             TestHome.OnDialog(Sub(f)
                                   Dim SubCateg As frmEvalSubCateg = DirectCast(f, frmEvalSubCateg)
+                                  SubCateg.Location = Point.Empty
                                   Opened = SubCateg.CategName & ": " & LegendNames(SubCateg.dgvLegend) & " / " & SubCateg.lblTotal.Text
                                   Dim Shot As Bitmap = Capture(SubCateg.picEvalSubCateg)
                                   Opened &= " / " & (Pixels(Shot, GraphicOptions.ExpDistrColors(0)) > 50 And Pixels(Shot, GraphicOptions.ExpDistrColors(1)) > 10)
