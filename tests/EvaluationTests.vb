@@ -258,6 +258,17 @@ Public Class EvaluationTests
             Lines = Capture(Eval.picEval)
             Assert.True(Pixels(Lines, GraphicOptions.DevDistrColors(0)) > 0 And Pixels(Lines, GraphicOptions.DevDistrColors(1)) > 0)
 
+            ' The legend menu changes the colour of a line.
+            Eval.dgvDistribution.ClearSelection()
+            Eval.dgvDistribution.Rows(5).Selected = True
+            TestHome.OnDialog(Sub(f)
+                                  Eval.cdlEval.Color = Color.Navy
+                                  f.Close()
+                              End Sub)
+            Eval.cmnChangeColor.PerformClick()
+            Assert.Equal(Color.Navy.ToArgb(), GraphicOptions.DevDistrColors(2).ToArgb())
+            Assert.True(Pixels(Capture(Eval.picEval), Color.Navy) > 0)
+
             ' Over the year the points are months.
             Eval.cmbShow.SelectedIndex = 3
             Hit(Eval, Capture(Eval.picEval), GraphicOptions.DevDistrColors(1), "Household Items 136.00 USD")
