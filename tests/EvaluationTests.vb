@@ -85,7 +85,7 @@ Public Class EvaluationTests
         Throw New Xunit.Sdk.XunitException(Value & " not under colour " & Wanted.ToString())
     End Function
 
-    ''' <summary>First pixel of colour Wanted, searched from the chart's centre outwards in rows.</summary>
+    ''' <summary>Inner pixel of an area of colour Wanted, searched in rows from the chart's middle down.</summary>
     Private Shared Function Find(Shot As Bitmap, Wanted As Color) As Point
         For y As Integer = Shot.Height \ 2 To Shot.Height - 1 Step 4
             For x As Integer = 0 To Shot.Width - 1 Step 4
