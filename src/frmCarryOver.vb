@@ -354,7 +354,7 @@ Public Class frmCarryOver
                     row(3) = CStr(TableCarryOverIncCurrent.Rows(i_count)(1))
                     row(4) = CStr(TableCarryOverIncCurrent.Rows(i_count)(2))
                     row(5) = CDate(TableCarryOverIncCurrent.Rows(i_count)(3))
-                    row(6) = CSng(TableCarryOverIncCurrent.Rows(i_count)(4))
+                    row(6) = CDbl(TableCarryOverIncCurrent.Rows(i_count)(4))
                     row(7) = CStr(TableCarryOverIncCurrent.Rows(i_count)(5))
                     TempTableCarryOverIncExpFixCurr.Rows.Add(row)
                 Next
@@ -372,7 +372,7 @@ Public Class frmCarryOver
                     row(3) = CStr(TableCarryOverExpFixCurrent.Rows(i_count)(1))
                     row(4) = CStr(TableCarryOverExpFixCurrent.Rows(i_count)(2))
                     row(5) = CDate(TableCarryOverExpFixCurrent.Rows(i_count)(3))
-                    row(6) = CSng(TableCarryOverExpFixCurrent.Rows(i_count)(4))
+                    row(6) = CDbl(TableCarryOverExpFixCurrent.Rows(i_count)(4))
                     row(7) = CStr(TableCarryOverExpFixCurrent.Rows(i_count)(5))
                     TempTableCarryOverIncExpFixCurr.Rows.Add(row)
                 Next

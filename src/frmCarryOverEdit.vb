@@ -1,7 +1,7 @@
 Public Class frmCarryOverEdit
 
     Private _ItemName As String
-    Private _ItemAmount As Single
+    Private _ItemAmount As Double
 
     Private _ItemCurr As String
     Private _ItemDate As Date
@@ -9,11 +9,11 @@ Public Class frmCarryOverEdit
 
     Private _ItemAmountEnabled As Boolean
 
-    Public Property ItemAmount As Single
+    Public Property ItemAmount As Double
         Get
             Return _ItemAmount
         End Get
-        Set(value As Single)
+        Set(value As Double)
             _ItemAmount = value
         End Set
     End Property
@@ -152,7 +152,7 @@ Public Class frmCarryOverEdit
 
         If txtAmount.Text <> "" Then
             If CType(txtAmount.Text, Single) <> 0 Then
-                ItemAmount = CType(txtAmount.Text, Single)
+                ItemAmount = CType(txtAmount.Text, Double)
                 ' Every accepted edit stamps today's date, whatever ItemDate held before.
                 ItemDate = Date.Today
                 Select Case cmbInterval.SelectedIndex

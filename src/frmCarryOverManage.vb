@@ -642,7 +642,7 @@ Public Class frmCarryOverManage
 
         'Datentypen festlegen
         TableView.Columns(3).DataType = GetType(DateTime)
-        TableView.Columns(4).DataType = GetType(Single)
+        TableView.Columns(4).DataType = GetType(Double)
 
         'Daten in Zieltabelle eintragen
         If Not IsNothing(Table) Then

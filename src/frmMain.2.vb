@@ -72,7 +72,9 @@ Partial Public Class frmMain
         If MainOptions.PasswordActive = True Then
             frmPassWord.ShowDialog()
             If frmPassWord.CheckPassed = False Then
+                RemoveHandler FormClosed, AddressOf frmMain_FormClosed
                 Me.Close()
+                Exit Sub
             End If
         End If
 
