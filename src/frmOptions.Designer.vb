@@ -626,7 +626,6 @@ Partial Class frmOptions
         Me.lblRewLink.Name = "lblRewLink"
         Me.lblRewLink.Size = New System.Drawing.Size(278, 56)
         Me.lblRewLink.TabIndex = 5
-        Me.lblRewLink.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'btnRewNew
         '
