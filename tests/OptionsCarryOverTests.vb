@@ -14,9 +14,9 @@ Public Class OptionsCarryOverTests
     ''' <summary>Answers the next frmEditSingleItem with Text and clicks Button.</summary>
     Private Shared Sub EnterItem(Text As String, Button As Button)
         TestHome.OnDialog(Sub(f)
-                              DirectCast(f, frmEditSingleItem).txtItem.Text = Text
-                              TestHome.Click(f, "OK")
-                          End Sub)
+            DirectCast(f, frmEditSingleItem).txtItem.Text = Text
+            TestHome.Click(f, "OK")
+        End Sub)
         Button.PerformClick()
     End Sub
 
@@ -54,28 +54,28 @@ Public Class OptionsCarryOverTests
         TestHome.Fresh()
         Dim Main As frmMain = TestHome.StartMain()
         TestHome.OnDialog(Sub(f)
-                              Dim o As frmOptions = DirectCast(f, frmOptions)
-                              o.cmbGenLanguage.SelectedIndex = 0
-                              o.chkGenRemarks.Checked = True
-                              o.chkGenSaveDefaultValues.Checked = False
-                              o.chkGenCarryOverExpFix.Checked = True
-                              o.chkGenPassWord.Checked = True
-                              o.txtGenPassWord.Text = "geheim"
-                              o.txtGenPassWordConf.Text = "geheim"
-                              o.cmbCurrCurrency.SelectedItem = "GBP"
-                              o.rdbCurrUseFixExchRate.Checked = True
-                              o.txtCurFixExchRate.Text = "1.5"
-                              o.btnOK.PerformClick()
-                          End Sub)
+            Dim o As frmOptions = DirectCast(f, frmOptions)
+            o.cmbGenLanguage.SelectedIndex = 0
+            o.chkGenRemarks.Checked = True
+            o.chkGenSaveDefaultValues.Checked = False
+            o.chkGenCarryOverExpFix.Checked = True
+            o.chkGenPassWord.Checked = True
+            o.txtGenPassWord.Text = "geheim"
+            o.txtGenPassWordConf.Text = "geheim"
+            o.cmbCurrCurrency.SelectedItem = "GBP"
+            o.rdbCurrUseFixExchRate.Checked = True
+            o.txtCurFixExchRate.Text = "1.5"
+            o.btnOK.PerformClick()
+        End Sub)
         Run(Main, "btnOptions_Click", Nothing, EventArgs.Empty)
         Assert.Equal("Einnahme", Main.rdbIncome.Text)
         Assert.True(Main.dgvIncome.Columns(3).Visible)
         Main.Close()
 
         TestHome.OnDialog(Sub(f)
-                              DirectCast(f, frmPassWord).txtPassWord.Text = "geheim"
-                              TestHome.Click(f, "OK")
-                          End Sub)
+            DirectCast(f, frmPassWord).txtPassWord.Text = "geheim"
+            TestHome.Click(f, "OK")
+        End Sub)
         Dim Second As frmMain = TestHome.StartMain()
         Assert.True(Second.Visible)
         Assert.Equal("Haushaltsbuch", Second.Text)
@@ -92,11 +92,11 @@ Public Class OptionsCarryOverTests
         Dim DefaultWidth As Integer = CInt(DefWidthColCateg * Main.dgvIncome.Width)
         Main.dgvIncome.Columns(1).Width = 40
         TestHome.OnDialog(Sub(f)
-                              Dim o As frmOptions = DirectCast(f, frmOptions)
-                              o.chkGenSaveColWidth.Checked = False
-                              o.btnGenColWidthReset.PerformClick()
-                              o.btnOK.PerformClick()
-                          End Sub)
+            Dim o As frmOptions = DirectCast(f, frmOptions)
+            o.chkGenSaveColWidth.Checked = False
+            o.btnGenColWidthReset.PerformClick()
+            o.btnOK.PerformClick()
+        End Sub)
         Run(Main, "btnOptions_Click", Nothing, EventArgs.Empty)
         Assert.InRange(Main.dgvIncome.Columns(1).Width, DefaultWidth - 1, DefaultWidth + 1)
         Main.dgvIncome.Columns(1).Width = 40
@@ -114,17 +114,17 @@ Public Class OptionsCarryOverTests
         Dim Main As frmMain = TestHome.StartMain()
         Dim Categories As Integer = CategInc.Length
         TestHome.OnDialog(Sub(f)
-                              Dim o As frmOptions = DirectCast(f, frmOptions)
-                              o.cmbGenLanguage.SelectedIndex = 0
-                              o.chkGenRemarks.Checked = True
-                              o.chkGenPassWord.Checked = True
-                              o.txtGenPassWord.Text = "x"
-                              o.txtGenPassWordConf.Text = "x"
-                              o.chkRewShowRewPointAcc.Checked = True
-                              o.tabOptions.SelectedTab = o.tabCategories
-                              EnterItem("Bonus", o.btnCategNew)
-                              o.btnCancel.PerformClick()
-                          End Sub)
+            Dim o As frmOptions = DirectCast(f, frmOptions)
+            o.cmbGenLanguage.SelectedIndex = 0
+            o.chkGenRemarks.Checked = True
+            o.chkGenPassWord.Checked = True
+            o.txtGenPassWord.Text = "x"
+            o.txtGenPassWordConf.Text = "x"
+            o.chkRewShowRewPointAcc.Checked = True
+            o.tabOptions.SelectedTab = o.tabCategories
+            EnterItem("Bonus", o.btnCategNew)
+            o.btnCancel.PerformClick()
+        End Sub)
         Run(Main, "btnOptions_Click", Nothing, EventArgs.Empty)
         Assert.Equal("Income", Main.rdbIncome.Text)
         Assert.Equal(New Object() {"English", False, False, False},
@@ -140,40 +140,40 @@ Public Class OptionsCarryOverTests
         Dim Main As frmMain = TestHome.StartMain()
         Dim Shown As String() = Nothing
         TestHome.OnDialog(Sub(f)
-                              Dim o As frmOptions = DirectCast(f, frmOptions)
-                              o.tabOptions.SelectedTab = o.tabCategories
-                              o.rdbCategInc.Checked = True
-                              EnterItem("Bonus", o.btnCategNew)
-                              EnterItem("Q2", o.btnSubCategNew)
-                              EnterItem("Q1", o.btnSubCategNew)
-                              EnterItem("Q0", o.btnSubCategNew)
-                              o.lstSubCateg.SelectedIndex = 0
-                              o.btnCategSort.PerformClick()       ' first click sorts descending
-                              o.btnCategSort.PerformClick()       ' second one ascending: Q0 Q1 Q2
-                              o.lstSubCateg.SelectedIndex = 2
-                              o.btnCategUp.PerformClick()         ' Q0 Q2 Q1
-                              o.lstSubCateg.SelectedIndex = 0
-                              o.btnSubCategDel.PerformClick()     ' Q2 Q1
-                              o.lstSubCateg.SelectedIndex = 1
-                              EnterItem("Q3", o.btnSubCategEdit)  ' Q2 Q3
-                              o.lstSubCateg.SelectedIndex = 0
-                              o.btnCategDown.PerformClick()       ' Q3 Q2
-                              o.lstSubCateg.SelectedIndex = -1      ' as a click on the category list does
-                              o.lstCateg.SelectedIndex = o.lstCateg.Items.Count - 1
-                              o.btnCategUp.PerformClick()         ' Bonus before Salary
-                              EnterItem("Prämie", o.btnCategEdit)
-                              EnterItem("Zinsen", o.btnCategNew)
-                              o.btnCategDown.PerformClick()       ' already last: nothing moves
-                              o.btnCategDel.PerformClick()
-                              EnterItem("Aktien", o.btnCategNew)
-                              o.btnCategSort.PerformClick()       ' third click: descending again
-                              Shown = o.lstCateg.Items.Cast(Of String).ToArray()
-                              o.rdbCategExpFix.Checked = True
-                              EnterItem("Miete", o.btnCategNew)
-                              o.rdbCategExpVar.Checked = True
-                              EnterItem("Kino", o.btnCategNew)
-                              o.btnOK.PerformClick()
-                          End Sub)
+            Dim o As frmOptions = DirectCast(f, frmOptions)
+            o.tabOptions.SelectedTab = o.tabCategories
+            o.rdbCategInc.Checked = True
+            EnterItem("Bonus", o.btnCategNew)
+            EnterItem("Q2", o.btnSubCategNew)
+            EnterItem("Q1", o.btnSubCategNew)
+            EnterItem("Q0", o.btnSubCategNew)
+            o.lstSubCateg.SelectedIndex = 0
+            o.btnCategSort.PerformClick()       ' first click sorts descending
+            o.btnCategSort.PerformClick()       ' second one ascending: Q0 Q1 Q2
+            o.lstSubCateg.SelectedIndex = 2
+            o.btnCategUp.PerformClick()         ' Q0 Q2 Q1
+            o.lstSubCateg.SelectedIndex = 0
+            o.btnSubCategDel.PerformClick()     ' Q2 Q1
+            o.lstSubCateg.SelectedIndex = 1
+            EnterItem("Q3", o.btnSubCategEdit)  ' Q2 Q3
+            o.lstSubCateg.SelectedIndex = 0
+            o.btnCategDown.PerformClick()       ' Q3 Q2
+            o.lstSubCateg.SelectedIndex = -1      ' as a click on the category list does
+            o.lstCateg.SelectedIndex = o.lstCateg.Items.Count - 1
+            o.btnCategUp.PerformClick()         ' Bonus before Salary
+            EnterItem("Prämie", o.btnCategEdit)
+            EnterItem("Zinsen", o.btnCategNew)
+            o.btnCategDown.PerformClick()       ' already last: nothing moves
+            o.btnCategDel.PerformClick()
+            EnterItem("Aktien", o.btnCategNew)
+            o.btnCategSort.PerformClick()       ' third click: descending again
+            Shown = o.lstCateg.Items.Cast(Of String).ToArray()
+            o.rdbCategExpFix.Checked = True
+            EnterItem("Miete", o.btnCategNew)
+            o.rdbCategExpVar.Checked = True
+            EnterItem("Kino", o.btnCategNew)
+            o.btnOK.PerformClick()
+        End Sub)
         Run(Main, "btnOptions_Click", Nothing, EventArgs.Empty)
         Assert.Equal({"Salary", "Prämie", "Aktien"}, Shown)
         Main.rdbIncome.Checked = True
@@ -196,27 +196,27 @@ Public Class OptionsCarryOverTests
         Dim Folder As String = TestHome.Fresh()
         Dim Main As frmMain = TestHome.StartMain()
         TestHome.OnDialog(Sub(f)
-                              Dim o As frmOptions = DirectCast(f, frmOptions)
-                              o.tabOptions.SelectedTab = o.tabRewPoints
-                              o.chkRewShowRewPointAcc.Checked = True
-                              For Each Name As String In {"Miles", "Temp"}
-                                  TestHome.OnDialog(Sub(d)
-                                                        Dim a As frmEditRewPointAcc = DirectCast(d, frmEditRewPointAcc)
-                                                        a.txtName.Text = Name
-                                                        a.txtLink.Text = "http://127.0.0.1/" & Name
-                                                        a.txtRemarks.Text = "card"
-                                                        TestHome.Click(d, "OK")
-                                                    End Sub)
-                                  o.btnRewNew.PerformClick()
-                              Next
-                              o.btnRewDel.PerformClick()
-                              TestHome.OnDialog(Sub(d)
-                                                    DirectCast(d, frmEditRewPointAcc).txtName.Text = "MilesPlus"
-                                                    TestHome.Click(d, "OK")
-                                                End Sub)
-                              o.btnRewEdit.PerformClick()
-                              o.btnOK.PerformClick()
-                          End Sub)
+            Dim o As frmOptions = DirectCast(f, frmOptions)
+            o.tabOptions.SelectedTab = o.tabRewPoints
+            o.chkRewShowRewPointAcc.Checked = True
+            For Each Name As String In {"Miles", "Temp"}
+                TestHome.OnDialog(Sub(d)
+                    Dim a As frmEditRewPointAcc = DirectCast(d, frmEditRewPointAcc)
+                    a.txtName.Text = Name
+                    a.txtLink.Text = "http://127.0.0.1/" & Name
+                    a.txtRemarks.Text = "card"
+                    TestHome.Click(d, "OK")
+                End Sub)
+                o.btnRewNew.PerformClick()
+            Next
+            o.btnRewDel.PerformClick()
+            TestHome.OnDialog(Sub(d)
+                DirectCast(d, frmEditRewPointAcc).txtName.Text = "MilesPlus"
+                TestHome.Click(d, "OK")
+            End Sub)
+            o.btnRewEdit.PerformClick()
+            o.btnOK.PerformClick()
+        End Sub)
         Run(Main, "btnOptions_Click", Nothing, EventArgs.Empty)
         Assert.Equal(4, Main.tabTableMain.TabCount)
         Main.tabTableMain.SelectedTab = Main.tabRewPoints
@@ -250,13 +250,13 @@ Public Class OptionsCarryOverTests
 
         Dim Refused As Boolean = False
         TestHome.OnDialog(Sub(f)
-                              Dim p As frmPassWord = DirectCast(f, frmPassWord)
-                              p.txtPassWord.Text = "falsch"
-                              TestHome.OnDialog(Sub(m) TestHome.Click(m, "OK"))
-                              TestHome.Click(p, "OK")
-                              Refused = p.DialogResult = DialogResult.None And Not p.CheckPassed
-                              TestHome.Click(p, "Cancel")
-                          End Sub)
+            Dim p As frmPassWord = DirectCast(f, frmPassWord)
+            p.txtPassWord.Text = "falsch"
+            TestHome.OnDialog(Sub(m) TestHome.Click(m, "OK"))
+            TestHome.Click(p, "OK")
+            Refused = p.DialogResult = DialogResult.None And Not p.CheckPassed
+            TestHome.Click(p, "Cancel")
+        End Sub)
         Dim Second As frmMain = TestHome.StartMain()
         Assert.True(Refused)
         Assert.False(Second.Visible)
@@ -273,15 +273,15 @@ Public Class OptionsCarryOverTests
                 Dim Message As Boolean = False
                 Dim StillOpen As Boolean = False
                 TestHome.OnDialog(Sub(f)
-                                      p.txtPassWord.Text = Entered
-                                      If Entered <> "geheim" Then TestHome.OnDialog(Sub(m)
-                                                                                       Message = True
-                                                                                       TestHome.Click(m, "OK")
-                                                                                   End Sub)
-                                      Run(p, "txtPassWord_KeyPress", p.txtPassWord, New KeyPressEventArgs(ChrW(13)))
-                                      StillOpen = p.DialogResult = DialogResult.None
-                                      If StillOpen Then TestHome.Click(p, "Cancel")
-                                  End Sub)
+                    p.txtPassWord.Text = Entered
+                    If Entered <> "geheim" Then TestHome.OnDialog(Sub(m)
+                        Message = True
+                        TestHome.Click(m, "OK")
+                    End Sub)
+                    Run(p, "txtPassWord_KeyPress", p.txtPassWord, New KeyPressEventArgs(ChrW(13)))
+                    StillOpen = p.DialogResult = DialogResult.None
+                    If StillOpen Then TestHome.Click(p, "Cancel")
+                End Sub)
                 p.ShowDialog()
                 Assert.Equal(Entered = "geheim", p.CheckPassed)
                 Assert.Equal(Entered <> "geheim", Message And StillOpen)
@@ -307,12 +307,12 @@ Public Class OptionsCarryOverTests
         For Each Item As ToolStripMenuItem In {Main.cmnWeekly, Main.cmnBiWeekly, Main.cmnQuarterly, Main.cmnSemiAnnual, Main.cmnAnnual, Main.cmnUserDefined, Main.cmnNotCarryOver, Main.cmnMonthly}
             If Item Is Main.cmnUserDefined Then
                 TestHome.OnDialog(Sub(f)
-                                      Dim d As frmCarryOverEdit = DirectCast(f, frmCarryOverEdit)
-                                      d.cmbInterval.SelectedIndex = 6
-                                      d.nudInterval.Value = 10
-                                      d.cmbEvery.SelectedIndex = 0
-                                      TestHome.Click(f, "OK")
-                                  End Sub)
+                    Dim d As frmCarryOverEdit = DirectCast(f, frmCarryOverEdit)
+                    d.cmbInterval.SelectedIndex = 6
+                    d.nudInterval.Value = 10
+                    d.cmbEvery.SelectedIndex = 0
+                    TestHome.Click(f, "OK")
+                End Sub)
             End If
             Item.PerformClick()
             Seen.Add(If(TableCarryOverIncome.Rows.Count = 0, "-", CStr(TableCarryOverIncome.Rows(0)(6))))
@@ -325,9 +325,9 @@ Public Class OptionsCarryOverTests
         Dim Second As frmMain = TestHome.StartMain()
         Dim Offered As Integer = -1
         TestHome.OnDialog(Sub(f)
-                              Offered = DirectCast(f, frmCarryOver).dgvCarryOver.RowCount
-                              TestHome.Click(f, "OK")
-                          End Sub)
+            Offered = DirectCast(f, frmCarryOver).dgvCarryOver.RowCount
+            TestHome.Click(f, "OK")
+        End Sub)
         Run(Second, "frmMain_Shown", Nothing, EventArgs.Empty)
         Assert.Equal(1, Offered)
         Assert.Equal({12.3, 12.3}, TableIncome.Rows.Cast(Of DataRow).Select(Function(r) CDbl(r(5))).ToArray())
@@ -346,34 +346,34 @@ Public Class OptionsCarryOverTests
         TableCarryOverIncome = CarryOverTable({"Salary", "", "", Start, 9.99, "USD", "1_m"}, {"Salary", "", "", Start, 12.3, "USD", "1_m"})
         Dim AfterInterval As Object() = Nothing
         TestHome.OnDialog(Sub(f)
-                              Dim o As frmOptions = DirectCast(f, frmOptions)
-                              TestHome.OnDialog(Sub(g)
-                                                    Dim m As frmCarryOverManage = DirectCast(g, frmCarryOverManage)
-                                                    m.dgvIncome.ClearSelection()
-                                                    m.dgvIncome.Rows(0).Selected = True
-                                                    m.cmnQuarterly.PerformClick()
-                                                    m.dgvIncome.ClearSelection()
-                                                    m.dgvIncome.Rows(0).Selected = True
-                                                    TestHome.OnDialog(Sub(d)
-                                                                          DirectCast(d, frmCarryOverEdit).cmbInterval.SelectedIndex = 5
-                                                                          TestHome.Click(d, "OK")
-                                                                      End Sub)
-                                                    m.btnEditIncome.PerformClick()
-                                                    AfterInterval = TableCarryOverIncome.Rows(0).ItemArray
-                                                    TestHome.OnDialog(Sub(d)
-                                                                          DirectCast(d, frmCarryOverEdit).txtAmount.Text = "10.5"
-                                                                          TestHome.Click(d, "OK")
-                                                                      End Sub)
-                                                    m.btnEditIncome.PerformClick()
-                                                    m.dgvIncome.ClearSelection()
-                                                    m.dgvIncome.Rows(1).Selected = True
-                                                    TestHome.OnDialog(Sub(d) TestHome.Click(d, "Yes"))
-                                                    m.btnDelIncome.PerformClick()
-                                                    m.btnOK.PerformClick()
-                                                End Sub)
-                              o.btnGenManageCarryOver.PerformClick()
-                              o.btnOK.PerformClick()
-                          End Sub)
+            Dim o As frmOptions = DirectCast(f, frmOptions)
+            TestHome.OnDialog(Sub(g)
+                Dim m As frmCarryOverManage = DirectCast(g, frmCarryOverManage)
+                m.dgvIncome.ClearSelection()
+                m.dgvIncome.Rows(0).Selected = True
+                m.cmnQuarterly.PerformClick()
+                m.dgvIncome.ClearSelection()
+                m.dgvIncome.Rows(0).Selected = True
+                TestHome.OnDialog(Sub(d)
+                    DirectCast(d, frmCarryOverEdit).cmbInterval.SelectedIndex = 5
+                    TestHome.Click(d, "OK")
+                End Sub)
+                m.btnEditIncome.PerformClick()
+                AfterInterval = TableCarryOverIncome.Rows(0).ItemArray
+                TestHome.OnDialog(Sub(d)
+                    DirectCast(d, frmCarryOverEdit).txtAmount.Text = "10.5"
+                    TestHome.Click(d, "OK")
+                End Sub)
+                m.btnEditIncome.PerformClick()
+                m.dgvIncome.ClearSelection()
+                m.dgvIncome.Rows(1).Selected = True
+                TestHome.OnDialog(Sub(d) TestHome.Click(d, "Yes"))
+                m.btnDelIncome.PerformClick()
+                m.btnOK.PerformClick()
+            End Sub)
+            o.btnGenManageCarryOver.PerformClick()
+            o.btnOK.PerformClick()
+        End Sub)
         Run(Main, "btnOptions_Click", Nothing, EventArgs.Empty)
         Assert.Equal({"Salary", "", "", Start, 9.99, "USD", "1_y"}, AfterInterval)
         Assert.Equal(1, TableCarryOverIncome.Rows.Count)
