@@ -318,6 +318,15 @@ Public Class OptionsCarryOverTests
             Seen.Add(If(TableCarryOverIncome.Rows.Count = 0, "-", CStr(TableCarryOverIncome.Rows(0)(6))))
         Next
         Assert.Equal({"1_w", "2_w", "3_m", "6_m", "1_y", "10_d", "-", "1_m"}, Seen)
+        MainOptions.CarryOverExpFix = True
+        Main.rdbExpFix.Checked = True
+        Main.dtpDate.Value = Today
+        Main.cmbCategory.SelectedIndex = 0
+        Main.txtNewItemAmount.Text = "9.99"
+        Main.btnAddIncExp.PerformClick()
+        Assert.Equal("1_m", TableCarryOverExpFix.Rows(0)(6))
+        Main.cmnQuarterly.PerformClick()
+        Assert.Equal(New Object() {"3_m", "1_m"}, New Object() {TableCarryOverExpFix.Rows(0)(6), TableCarryOverIncome.Rows(0)(6)})
         Main.Close()
 
         ' Under the test's bare Show, Mono closes at once the dialog that Shown opens (not so under
