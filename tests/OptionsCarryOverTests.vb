@@ -329,15 +329,15 @@ Public Class OptionsCarryOverTests
         Assert.Equal(New Object() {"3_m", "1_m"}, New Object() {TableCarryOverExpFix.Rows(0)(6), TableCarryOverIncome.Rows(0)(6)})
         Main.Close()
 
-        ' Under the test's bare Show, Mono closes at once the dialog that Shown opens (not so under
-        ' Application.Run), so Shown is raised once more here.
-        Dim Second As frmMain = TestHome.StartMain()
+        ' Under the test's bare Show, Mono may close at once the dialog that Shown opens (not so
+        ' under Application.Run); then Shown is raised once more here.
         Dim Offered As Integer = -1
         TestHome.OnDialog(Sub(f)
             Offered = DirectCast(f, frmCarryOver).dgvCarryOver.RowCount
             TestHome.Click(f, "OK")
         End Sub)
-        Run(Second, "frmMain_Shown", Nothing, EventArgs.Empty)
+        Dim Second As frmMain = TestHome.StartMain()
+        If Offered = -1 Then Run(Second, "frmMain_Shown", Nothing, EventArgs.Empty)
         Assert.Equal(1, Offered)
         Assert.Equal({12.3, 12.3}, TableIncome.Rows.Cast(Of DataRow).Select(Function(r) CDbl(r(5))).ToArray())
         Assert.Equal(Today.AddMonths(-1).AddMonths(1), CDate(TableIncome.Rows(1)(4)))
