@@ -71,9 +71,9 @@ Public Class frmImportConfirm
             Call mdlDataInOut.Categ_ReadIn(mdlDataInOut.CategExpFix, Path & "\KategAusFix.hb")
             Call mdlDataInOut.Categ_ReadIn(mdlDataInOut.CategExpVar, Path & "\KategAusVar.hb")
 
-            ' Options are read from the home path, not from the backup folder, and then
-            ' overwritten with the values saved above.
-            Call mdlDataInOut.MainOptions_Read(mdlDataInOut.HomePath & "HB90MainOpt.hb")
+            ' Options are read from the backup folder and then overwritten with the values
+            ' saved above.
+            Call mdlDataInOut.MainOptions_Read(Path & "\MainOptions.hb")
 
             mdlDataInOut.MainOptions.BackUpPath = BackupPath
             mdlDataInOut.MainOptions.Language = Language

@@ -1432,7 +1432,7 @@ Module mdlDataInOut
                                     Else
                                         TempField = ""
                                     End If
-                                    TempField = Replace(TempField, vbNewLine, "<br>")
+                                    TempField = Replace(TempField, vbLf, "<br>")
                                     'Replace separate character
                                     If (IsNumeric(TempField) = True) And (Delim = ",") Then
                                         TempField = Replace(TempField, ",", ".")
@@ -1447,7 +1447,7 @@ Module mdlDataInOut
                             End If
                             'Write the last field of the data record
                             TempField = Replace(CStr(ExportTable.Rows(FeldCount)(ExportTable.Columns.Count - 1)), vbNewLine, "<br>")
-                            TempField = Replace(TempField, vbNewLine, "<br>")
+                            TempField = Replace(TempField, vbLf, "<br>")
                             'Replace separate character
                             If (IsNumeric(TempField) = True) And (Delim = ",") Then
                                 TempField = Replace(TempField, ",", ".")

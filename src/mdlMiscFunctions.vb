@@ -677,7 +677,7 @@ Module mdlMiscFunctions
         Dim DirectoryName As String = Nothing
 
         ' Example: "C:\Data\book.xml" gives the file name "book.xml" (8 characters), and removing
-        ' it plus the separator leaves "C:\Data". An empty path or a path without a backslash
+        ' it plus the separator leaves "C:\Data". An empty path or a path without a \ or /
         ' returns Nothing.
         If Not (FilePath = "") Then
             FileName = GetFileNameFromPath(FilePath)
@@ -698,8 +698,9 @@ Module mdlMiscFunctions
         Dim FileName As String = Nothing
 
         If Not (FilePath = "") Then
+            FilePath = Replace(FilePath, "/", "\")
 
-            ' Without a backslash the whole path is the file name.
+            ' Without a backslash or slash the whole path is the file name.
             If InStr(FilePath, "\") = 0 Then
                 FileName = FilePath
 
