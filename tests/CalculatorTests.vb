@@ -210,7 +210,7 @@ Public Class CalculatorTests
     End Sub
 
     Private Shared Sub Enter(Conv As frmCurrCalculator, HandlerName As String)
-        GetType(frmCurrCalculator).GetMethod(HandlerName, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Conv, {Conv, New KeyPressEventArgs(ChrW(13))})
+        TestHome.CallPrivate(Conv, HandlerName, Conv, New KeyPressEventArgs(ChrW(13)))
     End Sub
 
     ''' <summary>

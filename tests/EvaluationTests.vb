@@ -6,7 +6,6 @@ Imports System.Reflection
 ''' 2026, and the data rules the charts are drawn from.
 ''' </summary>
 Public Class EvaluationTests
-    Private Shared ReadOnly Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
     ''' <summary>Lets the forms paint and run their queued events.</summary>
     Private Shared Sub Pump(Optional Milliseconds As Integer = 300)
@@ -96,7 +95,7 @@ Public Class EvaluationTests
     End Function
 
     Private Shared Sub Mouse(Form As Object, Handler As String, At As Point)
-        Form.GetType().GetMethod(Handler, Hidden).Invoke(Form, {Nothing, New MouseEventArgs(MouseButtons.Left, 1, At.X, At.Y, 0)})
+        TestHome.CallPrivate(Form, Handler, Nothing, New MouseEventArgs(MouseButtons.Left, 1, At.X, At.Y, 0))
     End Sub
 
     Private Shared Function LegendNames(Grid As DataGridView) As String
@@ -251,7 +250,7 @@ Public Class EvaluationTests
             Assert.Equal(0, Pixels(Capture(Eval.picEval), GraphicOptions.DevDistrColors(1)))
 
             ' The legend menu hides all, the select button shows all again.
-            Eval.GetType().GetMethod("cmnDeselectAll_Click", Hidden).Invoke(Eval, {Nothing, EventArgs.Empty})
+            TestHome.CallPrivate(Eval, "cmnDeselectAll_Click", Nothing, EventArgs.Empty)
             Lines = Capture(Eval.picEval)
             Assert.Equal(0, Pixels(Lines, GraphicOptions.DevDistrColors(0)) + Pixels(Lines, GraphicOptions.DevDistrColors(2)))
             Eval.btnDistrSelect.PerformClick()
@@ -369,7 +368,7 @@ Public Class EvaluationTests
                                       f.Close()
                                   End Sub)
                 Dim Name As String = If(Shown.Count Mod 2 = 0, "btnExpenses_Click", "btnDevelopment_Click")
-                Target.GetType().GetMethod(Name, Hidden).Invoke(Target, {Nothing, EventArgs.Empty})
+                TestHome.CallPrivate(Target, Name, Nothing, EventArgs.Empty)
             Next
             Assert.Equal({"frmFullVersionAd", "frmFullVersionAd", "frmFullVersionAd", "frmFullVersionAd"}, Shown)
             Assert.Equal("Overview", Eval.EvalName)

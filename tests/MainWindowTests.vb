@@ -6,11 +6,6 @@ Imports System.Reflection
 ''' </summary>
 Public Class MainWindowTests
 
-    ''' <summary>Calls a private member of frmMain, as the control's event would.</summary>
-    Private Shared Function CallPrivate(Target As Object, Name As String, ParamArray Args() As Object) As Object
-        Return Target.GetType().GetMethod(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(Target, Args)
-    End Function
-
     ''' <summary>Types an entry into the "Add new item" box and presses Enter in the amount box.</summary>
     Private Shared Sub AddEntry(Main As frmMain, Kind As RadioButton, Category As String, Amount As String, Optional Day As Date = Nothing)
         Kind.Checked = True
@@ -21,7 +16,7 @@ Public Class MainWindowTests
             Main.txtNewItemAmount.SelectionStart = Main.txtNewItemAmount.TextLength
             Main.txtNewItemAmount.SelectedText = Typed
         Next
-        CallPrivate(Main, "txtNewItemAmount_KeyPress", Main.txtNewItemAmount, New KeyPressEventArgs(Chr(13)))
+        TestHome.CallPrivate(Main, "txtNewItemAmount_KeyPress", Main.txtNewItemAmount, New KeyPressEventArgs(Chr(13)))
     End Sub
 
     Private Shared Sub EditAmount(Dialog As Form, Amount As String, Ok As Boolean)
@@ -80,7 +75,7 @@ Public Class MainWindowTests
             Main.btnIncEdit.PerformClick()
             Assert.Contains("60", Column(TableIncome, 5))
             TestHome.OnDialog(Sub(f) EditAmount(f, "99", False))
-            Main.dgvIncome.GetType().GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Main.dgvIncome, {EventArgs.Empty})
+            TestHome.CallPrivate(Main.dgvIncome, "OnDoubleClick", EventArgs.Empty)
             Assert.DoesNotContain("99", Column(TableIncome, 5))
 
             TestHome.OnDialog(Sub(f) TestHome.Click(f, "No"))
@@ -97,7 +92,7 @@ Public Class MainWindowTests
             Application.DoEvents()
             Dim Msg As New Message
             TestHome.OnDialog(Sub(f) TestHome.Click(f, "Yes"))
-            Assert.True(CBool(CallPrivate(Main, "ProcessCmdKey", Msg, Keys.Delete)))
+            Assert.True(CBool(TestHome.CallPrivate(Main, "ProcessCmdKey", Msg, Keys.Delete)))
             Assert.Equal(0, TableIncome.Rows.Count)
             Assert.Equal(0, Main.dgvIncome.RowCount)
             Assert.Equal("0.00", Main.lblSumIncAmount.Text)
@@ -130,12 +125,12 @@ Public Class MainWindowTests
 
             Main.dtpDate.Value = Today
             Main.cmbShow.Text = "last 3 months"
-            CallPrivate(Main, "cmbShow_KeyPress", Main.cmbShow, New KeyPressEventArgs(Chr(13)))
+            TestHome.CallPrivate(Main, "cmbShow_KeyPress", Main.cmbShow, New KeyPressEventArgs(Chr(13)))
             Assert.Equal("last 3 months...", Main.cmbShow.Text)
             Assert.Equal(Today.AddMonths(-3), Main.MainStartDate.Date)
             Assert.Equal(1, Main.dgvExpVar.RowCount)
             Main.cmbShow.Text = "this year"
-            CallPrivate(Main, "cmbShow_KeyPress", Main.cmbShow, New KeyPressEventArgs(Chr(13)))
+            TestHome.CallPrivate(Main, "cmbShow_KeyPress", Main.cmbShow, New KeyPressEventArgs(Chr(13)))
             Assert.Equal(3, Main.cmbShow.SelectedIndex)
             Assert.Equal(New Date(Today.Year, 1, 1), Main.MainStartDate)
         Finally
@@ -174,13 +169,13 @@ Public Class MainWindowTests
             MainOptions.ShowRewardPoints = True
             Main.tabTableMain.TabPages.Add(Main.tabRewPoints)
             TableRewPoints.Rows.Add("Gift card", Date.Today, "10", "", "")
-            CallPrivate(Main, "Show_Table_RewardPoints")
+            TestHome.CallPrivate(Main, "Show_Table_RewardPoints")
             Main.tabTableMain.SelectedTab = Main.tabIncome
 
             Main.txtSearch.Text = "gift"
             Dim Hits As New List(Of String)
             For Press As Integer = 1 To 3
-                CallPrivate(Main, "txtSearch_KeyPress", Main.txtSearch, New KeyPressEventArgs(Chr(13)))
+                TestHome.CallPrivate(Main, "txtSearch_KeyPress", Main.txtSearch, New KeyPressEventArgs(Chr(13)))
                 Dim Grid As DataGridView = Main.tabTableMain.SelectedTab.Controls.OfType(Of DataGridView)().First()
                 Hits.Add(Main.tabTableMain.SelectedTab.Name & ":" & CStr(Grid.SelectedRows(0).Cells(If(Grid Is Main.dgvRewPoints, 0, 1)).Value))
             Next

@@ -6,10 +6,6 @@ Imports System.Reflection
 ''' </summary>
 Public Class OptionsCarryOverTests
 
-    ''' <summary>Calls a private handler of a form, e.g. Run(Main, "btnOptions_Click", Nothing, EventArgs.Empty).</summary>
-    Private Shared Sub Run(Target As Object, Name As String, ParamArray Args() As Object)
-        Target.GetType().GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, Args)
-    End Sub
 
     ''' <summary>Answers the next frmEditSingleItem with Text and clicks Button.</summary>
     Private Shared Sub EnterItem(Text As String, Button As Button)
@@ -67,7 +63,7 @@ Public Class OptionsCarryOverTests
             o.txtCurFixExchRate.Text = "1.5"
             o.btnOK.PerformClick()
         End Sub)
-        Run(Main, "btnOptions_Click", Nothing, EventArgs.Empty)
+        TestHome.CallPrivate(Main, "btnOptions_Click", Nothing, EventArgs.Empty)
         Assert.Equal("Einnahme", Main.rdbIncome.Text)
         Assert.True(Main.dgvIncome.Columns(3).Visible)
         Main.Close()
@@ -97,7 +93,7 @@ Public Class OptionsCarryOverTests
             o.btnGenColWidthReset.PerformClick()
             o.btnOK.PerformClick()
         End Sub)
-        Run(Main, "btnOptions_Click", Nothing, EventArgs.Empty)
+        TestHome.CallPrivate(Main, "btnOptions_Click", Nothing, EventArgs.Empty)
         Assert.InRange(Main.dgvIncome.Columns(1).Width, DefaultWidth - 1, DefaultWidth + 1)
         Main.dgvIncome.Columns(1).Width = 40
         Main.Close()
@@ -125,7 +121,7 @@ Public Class OptionsCarryOverTests
             EnterItem("Bonus", o.btnCategNew)
             o.btnCancel.PerformClick()
         End Sub)
-        Run(Main, "btnOptions_Click", Nothing, EventArgs.Empty)
+        TestHome.CallPrivate(Main, "btnOptions_Click", Nothing, EventArgs.Empty)
         Assert.Equal("Income", Main.rdbIncome.Text)
         Assert.Equal(New Object() {"English", False, False, False},
                      New Object() {MainOptions.Language, MainOptions.Remarks, MainOptions.PasswordActive, MainOptions.ShowRewardPoints})
@@ -174,7 +170,7 @@ Public Class OptionsCarryOverTests
             EnterItem("Kino", o.btnCategNew)
             o.btnOK.PerformClick()
         End Sub)
-        Run(Main, "btnOptions_Click", Nothing, EventArgs.Empty)
+        TestHome.CallPrivate(Main, "btnOptions_Click", Nothing, EventArgs.Empty)
         Assert.Equal({"Salary", "Prämie", "Aktien"}, Shown)
         Main.rdbIncome.Checked = True
         Assert.Equal(Shown, Main.cmbCategory.Items.Cast(Of String).ToArray())
@@ -217,13 +213,13 @@ Public Class OptionsCarryOverTests
             o.btnRewEdit.PerformClick()
             o.btnOK.PerformClick()
         End Sub)
-        Run(Main, "btnOptions_Click", Nothing, EventArgs.Empty)
+        TestHome.CallPrivate(Main, "btnOptions_Click", Nothing, EventArgs.Empty)
         Assert.Equal(4, Main.tabTableMain.TabCount)
         Main.tabTableMain.SelectedTab = Main.tabRewPoints
         Application.DoEvents()
         Main.dgvRewPoints.Rows(0).Selected = True
         Main.txtRewBalance.Text = "1234.5"
-        Run(Main, "txtRewBalance_KeyPress", Main.txtRewBalance, New KeyPressEventArgs(ChrW(13)))
+        TestHome.CallPrivate(Main, "txtRewBalance_KeyPress", Main.txtRewBalance, New KeyPressEventArgs(ChrW(13)))
         Main.Close()
 
         Dim Lines As String() = File.ReadAllLines(Path.Combine(Folder, "HBDaten", "RewardPoints.csv"))
@@ -278,7 +274,7 @@ Public Class OptionsCarryOverTests
                         Message = True
                         TestHome.Click(m, "OK")
                     End Sub)
-                    Run(p, "txtPassWord_KeyPress", p.txtPassWord, New KeyPressEventArgs(ChrW(13)))
+                    TestHome.CallPrivate(p, "txtPassWord_KeyPress", p.txtPassWord, New KeyPressEventArgs(ChrW(13)))
                     StillOpen = p.DialogResult = DialogResult.None
                     If StillOpen Then TestHome.Click(p, "Cancel")
                 End Sub)
@@ -337,7 +333,7 @@ Public Class OptionsCarryOverTests
             TestHome.Click(f, "OK")
         End Sub)
         Dim Second As frmMain = TestHome.StartMain()
-        If Offered = -1 Then Run(Second, "frmMain_Shown", Nothing, EventArgs.Empty)
+        If Offered = -1 Then TestHome.CallPrivate(Second, "frmMain_Shown", Nothing, EventArgs.Empty)
         Assert.Equal(1, Offered)
         Assert.Equal({12.3, 12.3}, TableIncome.Rows.Cast(Of DataRow).Select(Function(r) CDbl(r(5))).ToArray())
         Assert.Equal(Today.AddMonths(-1).AddMonths(1), CDate(TableIncome.Rows(1)(4)))
@@ -383,7 +379,7 @@ Public Class OptionsCarryOverTests
             o.btnGenManageCarryOver.PerformClick()
             o.btnOK.PerformClick()
         End Sub)
-        Run(Main, "btnOptions_Click", Nothing, EventArgs.Empty)
+        TestHome.CallPrivate(Main, "btnOptions_Click", Nothing, EventArgs.Empty)
         Assert.Equal({"Salary", "", "", Start, 9.99, "USD", "1_y"}, AfterInterval)
         Assert.Equal(1, TableCarryOverIncome.Rows.Count)
         Assert.Equal({"Salary", "", "", Today, 10.5, "USD", "1_y"}, TableCarryOverIncome.Rows(0).ItemArray)

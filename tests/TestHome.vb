@@ -39,6 +39,11 @@ Friend Module TestHome
         Ticker.Start()
     End Sub
 
+    ''' <summary>Calls a private member of a form or control, as its event would.</summary>
+    Friend Function CallPrivate(Target As Object, Name As String, ParamArray Args() As Object) As Object
+        Return Target.GetType().GetMethod(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(Target, Args)
+    End Function
+
     ''' <summary>Clicks the button of Dialog whose text, without its access key mark, is Caption.</summary>
     Friend Sub Click(Dialog As Control, Caption As String)
         For Each Child As Control In Dialog.Controls

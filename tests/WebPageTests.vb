@@ -90,7 +90,7 @@ Public Class WebPageTests
                 Empty = MessagesOf(
                     Sub()
                         Shown.btnActivate.PerformClick()
-                        GetType(frmFullVersion).GetMethod("txtActivationCode_KeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Shown, {Shown.txtActivationCode, New KeyPressEventArgs(ChrW(13))})
+                        TestHome.CallPrivate(Shown, "txtActivationCode_KeyPress", Shown.txtActivationCode, New KeyPressEventArgs(ChrW(13)))
                     End Sub)
                 Shown.txtActivationCode.Text = "WRONG-CODE-0"
                 Wrong = MessagesOf(AddressOf Shown.btnActivate.PerformClick)
@@ -182,7 +182,7 @@ Public Class WebPageTests
             Dim Grid As DataGridView = Main.dgvRewPoints
             Grid.Rows(0).Selected = True
             Dim Down As New MouseEventArgs(MouseButtons.Left, 1, Grid.Columns(0).Width + Grid.Columns(1).Width + 5, Grid.ColumnHeadersHeight + 5, 0)
-            Assert.Equal(Url, Opened(Sub() GetType(frmMain).GetMethod("dgvRewPoints_MouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main, {Grid, Down})))
+            Assert.Equal(Url, Opened(Sub() TestHome.CallPrivate(Main, "dgvRewPoints_MouseDown", Grid, Down)))
 
             Dim Page As String = ""
             TestHome.OnDialog(
