@@ -21,14 +21,21 @@ Friend Module TestHome
     ''' <summary>
     ''' Runs Handler on the next modal window that opens (a dialog or a message box), from a
     ''' timer of the modal loop, so that ShowDialog or MsgBox returns to the code under test.
+    ''' The window must be seen on two ticks: a tick that comes through a DoEvents of the code
+    ''' while ShowDialog is still setting the window up would lose a Close under Mono.
     ''' </summary>
     Friend Sub OnDialog(Handler As Action(Of Form))
         Dim Known As New List(Of Form)(Application.OpenForms.Cast(Of Form)())
-        Dim Ticker As New Timer With {.Interval = 50}
+        Dim Seen As Form = Nothing
+        Dim Ticker As New Timer With {.Interval = 100}
         AddHandler Ticker.Tick,
             Sub()
                 For Each Candidate As Form In Application.OpenForms
                     If Candidate.Visible AndAlso Candidate.Modal AndAlso Not Known.Contains(Candidate) Then
+                        If Candidate IsNot Seen Then
+                            Seen = Candidate
+                            Exit Sub
+                        End If
                         Ticker.Stop()
                         Ticker.Dispose()
                         Handler(Candidate)
