@@ -269,9 +269,10 @@ Public Class frmCurrCalculator
 
         End Select
 
-        ' Unit rate for one unit of the input currency, with four decimals.
+        ' Unit rate for one unit of the upper box's currency, with four decimals (In and Out are
+        ' swapped when converting from the lower box).
         lblInfo.Text = lblInfo.Text & vbLf & "1 " & cmbInput.Text & " = " &
-                       Format(InCurrency.Factor / OutCurrency.Factor, "0.0000") & " " & cmbOutPut.Text
+                       Format(IIf(InputField, InCurrency.Factor / OutCurrency.Factor, OutCurrency.Factor / InCurrency.Factor), "0.0000") & " " & cmbOutPut.Text
 
     End Sub
 

@@ -497,7 +497,7 @@ Public Class frmEditItem
                 txtAmount.Focus()                           ' Set focus into amount-field with amount when amount = zero
                 Exit Sub
             Else
-                ItemAmount = CSng(txtAmount.Text)
+                ItemAmount = CDbl(txtAmount.Text)
             End If
         Else
             txtAmount.Text = ItemAmount                     ' restore amount

@@ -111,9 +111,9 @@ Public Class frmFullVersion
             End If
         End If
 
-        ' FullVersionPrice is text. CDbl parses it with the current culture, and the product is
+        ' FullVersionPrice is text, read culture-free by Val, and the product is
         ' narrowed to Single.
-        If ExchRateFromEuro > -1 Then FullVersionPriceDefaultCurr = CDbl(FullVersionPrice) * ExchRateFromEuro
+        If ExchRateFromEuro > -1 Then FullVersionPriceDefaultCurr = Val(FullVersionPrice) * ExchRateFromEuro
 
         ' Spanish has no case here, so the dialog texts fall back to English while the activation
         ' messages are in Spanish.

@@ -90,7 +90,7 @@ Public Class frmFullVersionAd
     End If
 
     ' Any factor above -1 passes, including 0, which would show a price of 0.00.
-    If sFactor > -1 Then sPrice = FullVersionPrice * sFactor
+    If sFactor > -1 Then sPrice = Val(FullVersionPrice) * sFactor
 
     Select Case MainOptions.Language
       Case "Deutsch"

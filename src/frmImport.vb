@@ -649,7 +649,7 @@ Public Class frmImport
                         DataImport_Income.Columns.Add("Amount")
                         DataImport_Income.Columns.Add("Currency")
                         DataImport_Income.Columns(2).DataType = GetType(DateTime)
-                        DataImport_Income.Columns(3).DataType = GetType(Single)
+                        DataImport_Income.Columns(3).DataType = GetType(Double)
 
                         Read_CSV_DEF(DataImport_Income, pful & "\" & "DataIncome.csv", True, ";")
                     End If
@@ -662,7 +662,7 @@ Public Class frmImport
                         DataImport_ExpFix.Columns.Add("Amount")
                         DataImport_ExpFix.Columns.Add("Currency")
                         DataImport_ExpFix.Columns(2).DataType = GetType(DateTime)
-                        DataImport_ExpFix.Columns(3).DataType = GetType(Single)
+                        DataImport_ExpFix.Columns(3).DataType = GetType(Double)
 
                         Read_CSV_DEF(DataImport_ExpFix, pful & "\" & "DataExpFix.csv", True, ";")
                     End If
@@ -675,7 +675,7 @@ Public Class frmImport
                         DataImport_ExpVar.Columns.Add("Amount")
                         DataImport_ExpVar.Columns.Add("Currency")
                         DataImport_ExpVar.Columns(2).DataType = GetType(DateTime)
-                        DataImport_ExpVar.Columns(3).DataType = GetType(Single)
+                        DataImport_ExpVar.Columns(3).DataType = GetType(Double)
 
                         Read_CSV_DEF(DataImport_ExpVar, pful & "\" & "DataExpVar.csv", True, ";")
                     End If
@@ -764,7 +764,7 @@ Public Class frmImport
                     DataImport_Income.Columns.Add("Amount")
                     DataImport_Income.Columns.Add("Currency")
                     DataImport_Income.Columns(3).DataType = GetType(DateTime)
-                    DataImport_Income.Columns(4).DataType = GetType(Single)
+                    DataImport_Income.Columns(4).DataType = GetType(Double)
 
                     Read_CSV_DEF(DataImport_Income, pful & "\" & "DataIncome_70.csv", True, ";")
                 End If
@@ -778,7 +778,7 @@ Public Class frmImport
                     DataImport_ExpFix.Columns.Add("Amount")
                     DataImport_ExpFix.Columns.Add("Currency")
                     DataImport_ExpFix.Columns(3).DataType = GetType(DateTime)
-                    DataImport_ExpFix.Columns(4).DataType = GetType(Single)
+                    DataImport_ExpFix.Columns(4).DataType = GetType(Double)
 
                     Read_CSV_DEF(DataImport_ExpFix, pful & "\" & "DataExpFix_70.csv", True, ";")
                 End If
@@ -792,7 +792,7 @@ Public Class frmImport
                     DataImport_ExpVar.Columns.Add("Amount")
                     DataImport_ExpVar.Columns.Add("Currency")
                     DataImport_ExpVar.Columns(3).DataType = GetType(DateTime)
-                    DataImport_ExpVar.Columns(4).DataType = GetType(Single)
+                    DataImport_ExpVar.Columns(4).DataType = GetType(Double)
 
                     Read_CSV_DEF(DataImport_ExpVar, pful & "\" & "DataExpVar_70.csv", True, ";")
                 End If

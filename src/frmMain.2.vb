@@ -11,6 +11,9 @@ Partial Public Class frmMain
         MainOptions_Read(HomePath & "HB90MainOpt.hb")
         GraphicOptions_ReadIn(HomePath & "HB90GraphicOptions.hb")
         ReadIn_IntervalHistory()
+        ' dtpDate_ValueChanged below runs cmbShow_SelectedIndexChanged, which overwrites the saved
+        ' time frame before it is read.
+        Dim SavedTimeFrame = MainOptions.SelTimeFrame
         dtpDate.Value = Today
         Me.Location = New System.Drawing.Point(CInt(MainOptions.StartPosX), CInt(MainOptions.StartPosY))
         ' A saved size that does not fit the working area in either dimension maximizes the
@@ -40,7 +43,7 @@ Partial Public Class frmMain
         rdbIncome.Checked = True
         ' The saved time frame must be a valid index of cmbShow, or the ComboBox throws
         ' ArgumentOutOfRangeException.
-        cmbShow.SelectedIndex = CInt(MainOptions.SelTimeFrame)
+        cmbShow.SelectedIndex = CInt(SavedTimeFrame)
         Show_Table(TableIncome, TableIncomeView, dgvIncome)
         Show_Table(TableExpFix, TableExpFixView, dgvExpFix)
         Show_Table(TableExpVar, TableExpVarView, dgvExpVar)

@@ -44,7 +44,7 @@ Partial Public Class frmMain
         ' -1 means no usable rate was found. Any rate found gives a converted price, e.g. a price
         ' of 10 at a rate of 1.1 gives 11.00.
         If sngExchRate > -1 Then
-            sngFullVersionPrice = FullVersionPrice * sngExchRate
+            sngFullVersionPrice = Val(FullVersionPrice) * sngExchRate
         End If
 
         Select Case MainOptions.Language

@@ -476,6 +476,7 @@ Public Class frmOptions
 
         Dim dlgNewCateg As New frmEditSingleItem
 
+        dlgNewCateg.NewItem = True
         dlgNewCateg.ShowDialog()
         ' An empty name from the dialog means no category is added.
         If dlgNewCateg.ItemName <> "" Then
@@ -544,6 +545,7 @@ Public Class frmOptions
             btnSubCategEdit.BackgroundImage = My.Resources.edit
             btnSubCategDel.Enabled = True
             btnSubCategDel.BackgroundImage = My.Resources.delete
+            dlgNewSubCateg.NewItem = True
             dlgNewSubCateg.ShowDialog()
             If dlgNewSubCateg.ItemName <> "" Then
                 If rdbCategInc.Checked Then

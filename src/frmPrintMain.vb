@@ -462,7 +462,7 @@ Public Class frmPrintMain
     ''' expenses are built from fixed and variable.
     ''' </summary>
     Private Sub btnPrint_Click(sender As Object, e As EventArgs) Handles btnPrint.Click
-        If chkTableSummary.Checked Or chkTableAllItems.Checked Or chkChartOverview.Checked Or chkChartOverviewMonth.Checked Or chkChartIncome.Checked Or chkChartExpFix.Checked Or chkChartExpVar.Checked Or chkChartExpAll.Checked Then
+        If chkTableSummary.Checked Or chkTableAllItems.Checked Or (chkChartOverview.Enabled And chkChartOverview.Checked) Or (chkChartOverviewMonth.Enabled And chkChartOverviewMonth.Checked) Or (chkChartIncome.Enabled And chkChartIncome.Checked) Or (chkChartExpFix.Enabled And chkChartExpFix.Checked) Or (chkChartExpVar.Enabled And chkChartExpVar.Checked) Or (chkChartExpAll.Enabled And chkChartExpAll.Checked) Then
             If TableViewEvalInc.Rows.Count > 0 Or TableViewEvalExpFix.Rows.Count > 0 Or TableViewEvalExpVar.Rows.Count > 0 Then
                 Select Case MainOptions.Language
                     Case "Deutsch"
