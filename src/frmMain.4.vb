@@ -505,6 +505,17 @@ Partial Public Class frmMain
         Return True
     End Function
 
+    ''' <summary>
+    ''' Mono's grid does not open a column header cell's ContextMenuStrip on a right-click, so the
+    ''' header's menu is opened here, as .NET does.
+    ''' </summary>
+    Private Sub GridView_MouseUp(sender As Object, e As MouseEventArgs) Handles dgvIncome.MouseUp, dgvExpFix.MouseUp, dgvExpVar.MouseUp, dgvRewPoints.MouseUp
+        Dim Hit As DataGridView.HitTestInfo = sender.HitTest(e.X, e.Y)
+        If e.Button = MouseButtons.Right And Hit.Type = DataGridViewHitTestType.ColumnHeader Then
+            sender.Columns(Hit.ColumnIndex).HeaderCell.ContextMenuStrip.Show(sender, e.Location)
+        End If
+    End Sub
+
     Private Sub dgvExpVar_DoubleClick(sender As Object, e As EventArgs) Handles dgvExpVar.DoubleClick
         btnExpVarEdit_Click(sender, e)
     End Sub

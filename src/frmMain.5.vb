@@ -309,6 +309,14 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub cmnContextIncExpFix_Opening(sender As Object, e As CancelEventArgs) Handles cmnContextIncExpFix.Opening
+        ' On a right-click on a column header, Mono opens the grid's own menu as well, before the
+        ' header's menu (GridView_MouseUp); .NET opens only the header's menu.
+        Dim Grid As DataGridView = cmnContextIncExpFix.SourceControl
+        Dim Pos As Point = Grid.PointToClient(Cursor.Position)
+        If Grid.HitTest(Pos.X, Pos.Y).Type = DataGridViewHitTestType.ColumnHeader Then
+            e.Cancel = True
+            Exit Sub
+        End If
 
         Dim SelIdx As Integer = -1
 

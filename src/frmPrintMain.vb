@@ -1860,9 +1860,9 @@ Public Class frmPrintMain
 
     ''' <summary>
     ''' Returns the height of the tallest column. Each column needs 1.2 times the "XX" height per
-    ''' line, with one extra line for every wrap or CR LF. For example, an "XX" height of 15 and a
-    ''' column that wraps twice gives 15 × 3 × 1.2 = 54. The result is an Integer, so fractions are
-    ''' rounded.
+    ''' line, with one extra line for every wrap or line break. For example, an "XX" height of 15
+    ''' and a column that wraps twice gives 15 × 3 × 1.2 = 54. The result is an Integer, so
+    ''' fractions are rounded.
     ''' </summary>
     Public Function Print_Determine_RowHeight(ByVal ColWidth() As Single, ByVal Data() As String, ByVal Font As Font, sender As Object, ByVal e As PrintPageEventArgs) As Integer
         ' The minimum height is a single line.
@@ -1887,8 +1887,9 @@ Public Class frmPrintMain
                     Else
                         Text = Text & Mid(Data(Side), CharPosn, 1)
                     End If
-                    'Increase rowheight for linebreak
-                    If Mid(Data(Side), CharPosn, 2) = vbCrLf Then
+                    'Increase rowheight for linebreak (counted at its LF: Mono's TextBox stores a
+                    'line break as LF alone, .NET's as CR LF)
+                    If Mid(Data(Side), CharPosn, 1) = vbLf Then
                         AddHeight = AddHeight + 1
                         Text = ""
                         Posn = 0
