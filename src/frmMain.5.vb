@@ -311,7 +311,7 @@ Partial Public Class frmMain
     Private Sub cmnContextIncExpFix_Opening(sender As Object, e As CancelEventArgs) Handles cmnContextIncExpFix.Opening
         ' On a right-click on a column header, Mono opens the grid's own menu as well, before the
         ' header's menu (GridView_MouseUp); .NET opens only the header's menu.
-        Dim Grid As DataGridView = cmnContextIncExpFix.SourceControl
+        Dim Grid As DataGridView = If(tabTableMain.SelectedIndex = 0, dgvIncome, dgvExpFix)
         Dim Pos As Point = Grid.PointToClient(Cursor.Position)
         If Grid.HitTest(Pos.X, Pos.Y).Type = DataGridViewHitTestType.ColumnHeader Then
             e.Cancel = True

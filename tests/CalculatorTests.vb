@@ -122,6 +122,7 @@ Public Class CalculatorTests
             Conv.txtOutPut.Text = "50"
             Enter(Conv, "txtOutPut_KeyPress")
             Assert.Equal("40.00", Conv.txtInput.Text)
+            Assert.EndsWith("1 EUR = 1.2500 USD", Conv.lblInfo.Text)
             Conv.Close()
             Assert.True(Main.btnCurrCalc.Enabled)
         Finally

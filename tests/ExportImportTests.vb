@@ -269,7 +269,7 @@ Public Class ExportImportTests
         Dim Folder As String = NewFolder()
         Dim Data As String = Folder & "/HouseholdAccountingBook/HBDaten"
         Directory.CreateDirectory(Data)
-        File.WriteAllText(Data & "/DataIncome.csv", "Category;Sub category;Date;Amount;Currency" & vbLf & "Old6;;3/2/2026;1000;EUR" & vbLf)
+        File.WriteAllText(Data & "/DataIncome.csv", "Category;Sub category;Date;Amount;Currency" & vbLf & "Old6;;3/2/2026;33.30;EUR" & vbLf)
         TestHome.Fresh()
         Dim Main As frmMain = TestHome.StartMain()
         Dim Said As New List(Of String)
@@ -284,17 +284,17 @@ Public Class ExportImportTests
         Import.btnImport.PerformClick()
         Assert.False(Import.Visible)
         Assert.Equal({"The following items were found: Income: 1 items, Fixed Expenses: 0 items and Variable Expenses: 0 items. These items will be added to your current data."}, Said)
-        Assert.Equal("Old6", TableIncome.Rows(0)("Category"))
+        Assert.Equal({"Old6", "33.3"}, {TableIncome.Rows(0)("Category"), CStr(TableIncome.Rows(0)("Amount"))})
         Assert.True(File.Exists(Data & "/DataIncome_AlreadyImp.csv"))
 
-        File.WriteAllText(Data & "/DataExpVar_70.csv", "ID;Category;Sub category;Date;Amount;Currency" & vbLf & "5;Old7;Fuel;3/3/2026;60;EUR" & vbLf)
+        File.WriteAllText(Data & "/DataExpVar_70.csv", "ID;Category;Sub category;Date;Amount;Currency" & vbLf & "5;Old7;Fuel;3/3/2026;44.40;EUR" & vbLf)
         Dim Again As New frmImport
         Again.Show()
         Dim Success As Boolean
         Steps(Sub(f) TestHome.Click(f, "Yes"))
         Again.Import_OldData(Folder, False, Success)
         Assert.True(Success)
-        Assert.Equal({"Old7", "Fuel", "", "60"}, {TableExpVar.Rows(0)("Category"), TableExpVar.Rows(0)("Sub category"), TableExpVar.Rows(0)("Remarks"), CStr(TableExpVar.Rows(0)("Amount"))})
+        Assert.Equal({"Old7", "Fuel", "", "44.4"}, {TableExpVar.Rows(0)("Category"), TableExpVar.Rows(0)("Sub category"), TableExpVar.Rows(0)("Remarks"), CStr(TableExpVar.Rows(0)("Amount"))})
         Assert.True(File.Exists(Data & "/DataExpVar_70_AlreadyImp.csv"))
         Again.Close()
         Main.Close()

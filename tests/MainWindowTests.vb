@@ -71,9 +71,9 @@ Public Class MainWindowTests
             AddEntry(Main, Main.rdbIncome, "Salary", "100")
             AddEntry(Main, Main.rdbIncome, "Bonus", "50")
             ' The added row is selected; OK in the edit dialog saves, closing it keeps the row.
-            TestHome.OnDialog(Sub(f) EditAmount(f, "60", True))
+            TestHome.OnDialog(Sub(f) EditAmount(f, "52.3", True))
             Main.btnIncEdit.PerformClick()
-            Assert.Contains("60", Column(TableIncome, 5))
+            Assert.Contains("52.3", Column(TableIncome, 5))
             TestHome.OnDialog(Sub(f) EditAmount(f, "99", False))
             TestHome.CallPrivate(Main.dgvIncome, "OnDoubleClick", EventArgs.Empty)
             Assert.DoesNotContain("99", Column(TableIncome, 5))
@@ -195,6 +195,7 @@ Public Class MainWindowTests
         AddEntry(Main, Main.rdbIncome, "Salary", "100")
         AddEntry(Main, Main.rdbExpFix, "Rent", "40")
         AddEntry(Main, Main.rdbExpVar, "Food", "7.25")
+        Main.cmbShow.SelectedIndex = 3      ' selected year..., saved as the time frame to show
         ' Closing with selected rows raises no error while the window is taken down.
         Dim Errors As New List(Of Exception)
         Dim Catcher As New Threading.ThreadExceptionEventHandler(Sub(s, e) Errors.Add(e.Exception))
@@ -215,6 +216,7 @@ Public Class MainWindowTests
             Assert.Equal("Rent", CStr(Second.dgvExpFix.Rows(0).Cells(1).Value))
             Assert.Equal("7.25", Second.lblTabExpVarAmount.Text)
             Assert.Equal("52.75", Second.lblSumProfitAmount.Text)
+            Assert.Equal(3, Second.cmbShow.SelectedIndex)
         Finally
             Second.Close()
         End Try

@@ -7,14 +7,17 @@ Imports System.Reflection
 Public Class OptionsCarryOverTests
 
 
-    ''' <summary>Answers the next frmEditSingleItem with Text and clicks Button.</summary>
-    Private Shared Sub EnterItem(Text As String, Button As Button)
+    ''' <summary>Answers the next frmEditSingleItem with Text and clicks Button; returns its title.</summary>
+    Private Shared Function EnterItem(Text As String, Button As Button) As String
+        Dim Title As String = Nothing
         TestHome.OnDialog(Sub(f)
+            Title = f.Text
             DirectCast(f, frmEditSingleItem).txtItem.Text = Text
             TestHome.Click(f, "OK")
         End Sub)
         Button.PerformClick()
-    End Sub
+        Return Title
+    End Function
 
     ''' <summary>An empty carry-over table as Read_CarryOverIncExpFix builds it.</summary>
     Private Shared Function CarryOverTable(ParamArray Rows()() As Object) As DataTable
@@ -95,6 +98,14 @@ Public Class OptionsCarryOverTests
         End Sub)
         TestHome.CallPrivate(Main, "btnOptions_Click", Nothing, EventArgs.Empty)
         Assert.InRange(Main.dgvIncome.Columns(1).Width, DefaultWidth - 1, DefaultWidth + 1)
+        ' A right-click on a column header opens the header's menu, whose item resets the widths.
+        Main.dgvIncome.Columns(1).Width = 40
+        Dim Header As Rectangle = Main.dgvIncome.GetColumnDisplayRectangle(1, True)
+        TestHome.CallPrivate(Main.dgvIncome, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, Header.X + 5, 5, 0))
+        Assert.True(Main.cmnContextHeader.Visible)
+        Main.cmnResetColWidth.PerformClick()
+        Main.cmnContextHeader.Close()
+        Assert.InRange(Main.dgvIncome.Columns(1).Width, DefaultWidth - 1, DefaultWidth + 1)
         Main.dgvIncome.Columns(1).Width = 40
         Main.Close()
 
@@ -135,12 +146,12 @@ Public Class OptionsCarryOverTests
         Dim Folder As String = TestHome.Fresh()
         Dim Main As frmMain = TestHome.StartMain()
         Dim Shown As String() = Nothing
+        Dim Titles As String() = Nothing
         TestHome.OnDialog(Sub(f)
             Dim o As frmOptions = DirectCast(f, frmOptions)
             o.tabOptions.SelectedTab = o.tabCategories
             o.rdbCategInc.Checked = True
-            EnterItem("Bonus", o.btnCategNew)
-            EnterItem("Q2", o.btnSubCategNew)
+            Titles = {EnterItem("Bonus", o.btnCategNew), EnterItem("Q2", o.btnSubCategNew)}
             EnterItem("Q1", o.btnSubCategNew)
             EnterItem("Q0", o.btnSubCategNew)
             o.lstSubCateg.SelectedIndex = 0
@@ -172,6 +183,7 @@ Public Class OptionsCarryOverTests
         End Sub)
         TestHome.CallPrivate(Main, "btnOptions_Click", Nothing, EventArgs.Empty)
         Assert.Equal({"Salary", "Prämie", "Aktien"}, Shown)
+        Assert.Equal({"New item...", "New item..."}, Titles)
         Main.rdbIncome.Checked = True
         Assert.Equal(Shown, Main.cmbCategory.Items.Cast(Of String).ToArray())
         Main.cmbCategory.SelectedIndex = 1
@@ -298,6 +310,11 @@ Public Class OptionsCarryOverTests
         Main.txtNewItemAmount.Text = "12.3"
         Main.btnAddIncExp.PerformClick()
         Assert.Equal("1_m", TableCarryOverIncome.Rows(0)(6))
+        ' Over a column header the grid's own menu stays shut (the header's menu opens instead).
+        Dim Header As Rectangle = Main.dgvIncome.GetColumnDisplayRectangle(1, True)
+        Cursor.Position = Main.dgvIncome.PointToScreen(New Point(Header.X + 5, 5))
+        Main.cmnContextIncExpFix.Show(Main.dgvIncome, New Point(Header.X + 5, 5))
+        Assert.False(Main.cmnContextIncExpFix.Visible)
 
         Dim Seen As New List(Of String)
         For Each Item As ToolStripMenuItem In {Main.cmnWeekly, Main.cmnBiWeekly, Main.cmnQuarterly, Main.cmnSemiAnnual, Main.cmnAnnual, Main.cmnUserDefined, Main.cmnNotCarryOver, Main.cmnMonthly}

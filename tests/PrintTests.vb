@@ -90,6 +90,13 @@ Public Class PrintTests
             Assert.Equal(2, After.Count)
             ' The item of the period adds one line, the one of last year none.
             Assert.Equal(Before.Sum() + 1, After.Sum())
+            ' A remark's line break, LF alone (Mono's TextBox) or CR LF, makes its row taller.
+            Using Report As New frmPrintMain, Page As New Bitmap(10, 10), G As Graphics = Graphics.FromImage(Page)
+                Dim Args As New PrintPageEventArgs(G, Rectangle.Empty, Rectangle.Empty, Nothing)
+                Dim Height = Function(Remark As String) Report.Print_Determine_RowHeight({300.0F}, {Remark}, Report.Font, Nothing, Args)
+                Assert.True(Height("aunt" & vbLf & "and uncle") > Height("aunt and uncle"))
+                Assert.Equal(Height("aunt" & vbCrLf & "and uncle"), Height("aunt" & vbLf & "and uncle"))
+            End Using
         Finally
             Main.Close()
         End Try
@@ -102,6 +109,21 @@ Public Class PrintTests
         Try
             Add(Main, Main.rdbExpVar, Today, "Groceries", "Shop", "12")
             Assert.Equal(1, PrintReport(Main).Count)
+            ' Without tables, the free version's ticked but disabled charts are no print item either.
+            Dim Said As String = Nothing
+            TestHome.OnDialog(Sub(f)
+                                  Dim Report As frmPrintMain = DirectCast(f, frmPrintMain)
+                                  Report.chkTableSummary.Checked = False
+                                  Report.chkTableAllItems.Checked = False
+                                  TestHome.OnDialog(Sub(m)
+                                                        Said = CStr(m.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(m))
+                                                        m.Close()
+                                                    End Sub)
+                                  Report.btnPrint.PerformClick()
+                                  Report.Close()
+                              End Sub)
+            Main.btnPrint.PerformClick()
+            Assert.Equal("Please select at least one print item!", Said)
             MainOptions.FullVersion = True
             Assert.True(PrintReport(Main).Count > 1)
         Finally

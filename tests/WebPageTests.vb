@@ -146,6 +146,20 @@ Public Class WebPageTests
             Assert.True(AdStaysOpen)
             Assert.False(MainOptions.FullVersion)
 
+            ' Under a German culture the price text "5.49" still reads as 5.49 € in all three places.
+            Dim Culture As Globalization.CultureInfo = Thread.CurrentThread.CurrentCulture
+            Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            Try
+                Using Ad As New frmFullVersionAd With {.FunctionName = "Expenses"}, Full As New frmFullVersion
+                    TestHome.CallPrivate(Main, "SetLanguageMain")
+                    TestHome.CallPrivate(Ad, "SetLanguageFullVersionAd")
+                    TestHome.CallPrivate(Full, "SetLanguageFullVersion")
+                    Assert.All({Main.btnFullVersion.Text, Ad.lblDescription.Text, Full.lblDescription.Text}, Sub(t) Assert.Contains("5.49 € (10,98 USD)", t))
+                End Using
+            Finally
+                Thread.CurrentThread.CurrentCulture = Culture
+            End Try
+
             For Each Lang As String In {"Deutsch", "English", "Espanol"}
                 MainOptions.Language = Lang
                 For Each Func As String In {"Expenses", "Development", "Print"}
