@@ -31,7 +31,7 @@ Public Class ExportImportTests
     ''' <summary>Notes a message box's text in Said and presses Button (closes it if it has none).</summary>
     Private Shared Function Answer(Said As List(Of String), Button As String) As Action(Of Form)
         Return Sub(f)
-                   Said.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                   Said.Add(TestHome.MessageText(f))
                    TestHome.Click(f, Button)
                    If f.Visible Then f.Close()
                End Sub

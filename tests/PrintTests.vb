@@ -116,7 +116,7 @@ Public Class PrintTests
                                   Report.chkTableSummary.Checked = False
                                   Report.chkTableAllItems.Checked = False
                                   TestHome.OnDialog(Sub(m)
-                                                        Said = CStr(m.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(m))
+                                                        Said = TestHome.MessageText(m)
                                                         m.Close()
                                                     End Sub)
                                   Report.btnPrint.PerformClick()

@@ -51,6 +51,11 @@ Friend Module TestHome
         Return Target.GetType().GetMethod(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(Target, Args)
     End Function
 
+    ''' <summary>The text of a Mono message box (Nothing for any other window).</summary>
+    Friend Function MessageText(Box As Form) As String
+        Return CStr(Box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Box))
+    End Function
+
     ''' <summary>Clicks the button of Dialog whose text, without its access key mark, is Caption.</summary>
     Friend Sub Click(Dialog As Control, Caption As String)
         For Each Child As Control In Dialog.Controls

@@ -246,7 +246,7 @@ Public Class WebPageTests
         AddHandler Ticker.Tick,
             Sub()
                 For Each Box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm").ToList()
-                    Texts.Add(CStr(Box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Box)))
+                    Texts.Add(TestHome.MessageText(Box))
                     TestHome.Click(Box, "OK")
                 Next
             End Sub
