@@ -127,6 +127,19 @@ Public Class frmCarryOverManage
         Remove_Items_From_Table_CarryOver(TableCarryOverExpFix, TableCarryOverExpFixView, dgvExpFix)
     End Sub
 
+    ''' <summary>
+    ''' Mono's grid does not open a column header cell's ContextMenuStrip on a right-click, so the
+    ''' header's menu is opened here, as .NET does. It is cmnContextHeader, which Show_Table_CarryOver
+    ''' gives every header cell: Mono rebuilds the columns of the grid on the other tab when that tab
+    ''' is first shown, and the rebuilt header cells have no menu.
+    ''' </summary>
+    Private Sub GridView_MouseUp(sender As Object, e As MouseEventArgs) Handles dgvIncome.MouseUp, dgvExpFix.MouseUp
+        Dim Hit As DataGridView.HitTestInfo = sender.HitTest(e.X, e.Y)
+        If e.Button = MouseButtons.Right And Hit.Type = DataGridViewHitTestType.ColumnHeader Then
+            cmnContextHeader.Show(sender, e.Location)
+        End If
+    End Sub
+
 
     ''' <summary>
     ''' Resets only the fractions of the tab that is open, then reapplies widths to both grids. The
@@ -167,6 +180,14 @@ Public Class frmCarryOverManage
     ''' the six fixed entries is shown as user defined. With no selection, nothing is checked.
     ''' </summary>
     Private Sub cmnContextIncExpFix_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles cmnContextIncExpFix.Opening
+        ' On a right-click on a column header, Mono opens the grid's own menu as well, before the
+        ' header's menu (GridView_MouseUp); .NET opens only the header's menu.
+        Dim Grid As DataGridView = If(tabIncExpFix.SelectedIndex = 0, dgvIncome, dgvExpFix)
+        Dim Pos As Point = Grid.PointToClient(Cursor.Position)
+        If Grid.HitTest(Pos.X, Pos.Y).Type = DataGridViewHitTestType.ColumnHeader Then
+            e.Cancel = True
+            Exit Sub
+        End If
 
         Dim intSelectedCarryOverIdx As Integer = -1
 

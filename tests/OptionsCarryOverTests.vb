@@ -367,10 +367,26 @@ Public Class OptionsCarryOverTests
         Dim Start As Date = Today.AddDays(-20)
         TableCarryOverIncome = CarryOverTable({"Salary", "", "", Start, 9.99, "USD", "1_m"}, {"Salary", "", "", Start, 12.3, "USD", "1_m"})
         Dim AfterInterval As Object() = Nothing
+        Dim HeaderMenus As New List(Of Boolean)
         TestHome.OnDialog(Sub(f)
             Dim o As frmOptions = DirectCast(f, frmOptions)
             TestHome.OnDialog(Sub(g)
                 Dim m As frmCarryOverManage = DirectCast(g, frmCarryOverManage)
+                ' A right-click on a column header of either tab (the second one empty) opens only the
+                ' header's menu, whose item resets the widths.
+                For Each Grid As DataGridView In {m.dgvIncome, m.dgvExpFix}
+                    m.tabIncExpFix.SelectedIndex = If(Grid Is m.dgvIncome, 0, 1)
+                    Dim Header As Rectangle = Grid.GetColumnDisplayRectangle(1, True)
+                    Grid.Columns(1).Width += 40
+                    Cursor.Position = Grid.PointToScreen(New Point(Header.X + 5, 5))
+                    m.cmnContextIncExpFix.Show(Grid, New Point(Header.X + 5, 5))
+                    TestHome.CallPrivate(Grid, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, Header.X + 5, 5, 0))
+                    HeaderMenus.AddRange({m.cmnContextIncExpFix.Visible, m.cmnContextHeader.Visible})
+                    m.cmnResetColWidth.PerformClick()
+                    m.cmnContextHeader.Close()
+                    HeaderMenus.Add(Math.Abs(Grid.Columns(1).Width - DefWidthColSubCategCO * Grid.Width) <= 1)
+                Next
+                m.tabIncExpFix.SelectedIndex = 0
                 m.dgvIncome.ClearSelection()
                 m.dgvIncome.Rows(0).Selected = True
                 m.cmnQuarterly.PerformClick()
@@ -397,6 +413,7 @@ Public Class OptionsCarryOverTests
             o.btnOK.PerformClick()
         End Sub)
         TestHome.CallPrivate(Main, "btnOptions_Click", Nothing, EventArgs.Empty)
+        Assert.Equal({False, True, True, False, True, True}, HeaderMenus)
         Assert.Equal({"Salary", "", "", Start, 9.99, "USD", "1_y"}, AfterInterval)
         Assert.Equal(1, TableCarryOverIncome.Rows.Count)
         Assert.Equal({"Salary", "", "", Today, 10.5, "USD", "1_y"}, TableCarryOverIncome.Rows(0).ItemArray)
