@@ -27,6 +27,7 @@ Public Class frmCalculator
     ''' conversion of Value_1 writes into lblResult, which also follows the current culture.
     ''' </summary>
     Dim DecSeperator As System.Globalization.NumberFormatInfo = System.Globalization.NumberFormatInfo.CurrentInfo
+    Dim ResizeFont As System.Drawing.Font = Nothing
 
     Private Sub frmCalculator_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' The main window's calculator button stays disabled while this form is open; FormClosed
@@ -172,6 +173,7 @@ Public Class frmCalculator
 
         ' Font size in points is 9/32 of the display height, so 32 pixels give 9 pt. It must
         ' follow the display height set above.
+        If lblResult.Height <= 0 Then Exit Sub
         Dim InitialFontSize As New System.Drawing.Font(lblResult.Font.Name, 0.28125 * lblResult.Height)
         lblResult.Font = InitialFontSize
         btnCE.Font = InitialFontSize
@@ -193,6 +195,8 @@ Public Class frmCalculator
         btn0.Font = InitialFontSize
         btnPoint.Font = InitialFontSize
         btnSign.Font = InitialFontSize
+        If ResizeFont IsNot Nothing Then ResizeFont.Dispose()
+        ResizeFont = InitialFontSize
     End Sub
 
     ''' <summary>
@@ -315,7 +319,7 @@ Public Class frmCalculator
                 If PercentClick = False Then
                     ' On the first operator the display becomes the first operand. After a
                     ' percent, the value computed there is shown instead of being read back.
-                    Value_1 = lblResult.Text
+                    Value_1 = DisplayValue()
                 Else
                     lblResult.Text = Value_1
                     PercentClick = False
@@ -326,7 +330,7 @@ Public Class frmCalculator
                     ' On a further operator the display becomes the second operand, unless percent
                     ' already set it, and the pending operator is evaluated. The other three
                     ' operator handlers follow the same steps.
-                    Value_2 = lblResult.Text
+                    Value_2 = DisplayValue()
                 Else
                     PercentClick = False
                 End If
@@ -341,7 +345,7 @@ Public Class frmCalculator
         If OperatorClick = False Then
             If [Operator] = "" Then
                 If PercentClick = False Then
-                    Value_1 = lblResult.Text
+                    Value_1 = DisplayValue()
                 Else
                     lblResult.Text = Value_1
                     PercentClick = False
@@ -349,7 +353,7 @@ Public Class frmCalculator
                 [Operator] = "Subtr"
             Else
                 If PercentClick = False Then
-                    Value_2 = lblResult.Text
+                    Value_2 = DisplayValue()
                 Else
                     PercentClick = False
                 End If
@@ -364,7 +368,7 @@ Public Class frmCalculator
         If OperatorClick = False Then
             If [Operator] = "" Then
                 If PercentClick = False Then
-                    Value_1 = lblResult.Text
+                    Value_1 = DisplayValue()
                 Else
                     lblResult.Text = Value_1
                     PercentClick = False
@@ -372,7 +376,7 @@ Public Class frmCalculator
                 [Operator] = "Mult"
             Else
                 If PercentClick = False Then
-                    Value_2 = lblResult.Text
+                    Value_2 = DisplayValue()
                 Else
                     PercentClick = False
                 End If
@@ -387,7 +391,7 @@ Public Class frmCalculator
         If OperatorClick = False Then
             If [Operator] = "" Then
                 If PercentClick = False Then
-                    Value_1 = lblResult.Text
+                    Value_1 = DisplayValue()
                 Else
                     lblResult.Text = Value_1
                     PercentClick = False
@@ -395,7 +399,7 @@ Public Class frmCalculator
                 [Operator] = "Div"
             Else
                 If PercentClick = False Then
-                    Value_2 = lblResult.Text
+                    Value_2 = DisplayValue()
                 Else
                     PercentClick = False
                 End If
@@ -411,12 +415,12 @@ Public Class frmCalculator
             If [Operator] = "" Then
                 ' With no operator pending, the display divided by 100 becomes the first operand:
                 ' 50 % = shows 0.5.
-                Value_1 = CSng(lblResult.Text) / 100
+                Value_1 = DisplayValue() / 100
             Else
                 ' With an operator pending, the percent is taken of the first operand: 200 + 10 %
                 ' = gives 200 + 20 = 220. The display does not change until an operator or = is
                 ' pressed.
-                Value_2 = Value_1 * CSng(lblResult.Text) / 100
+                Value_2 = Value_1 * DisplayValue() / 100
             End If
             PercentClick = True
         End If
@@ -427,7 +431,7 @@ Public Class frmCalculator
         ' no operator pending it only shows a percent result.
         If [Operator] <> "" And OperatorClick = False Then
             If PercentClick = False Then
-                Value_2 = lblResult.Text
+                Value_2 = DisplayValue()
             Else
                 PercentClick = False
             End If
@@ -588,6 +592,14 @@ Public Class frmCalculator
         lblResult.Text = Value_1
         Value_2 = 0
     End Sub
+
+    ''' <summary>
+    ''' The display as a number; a lone "-" counts as 0.
+    ''' </summary>
+    Private Function DisplayValue() As Single
+        If lblResult.Text = "-" Then Return 0
+        Return CSng(lblResult.Text)
+    End Function
 
     Private Sub KeyPress_Anywhere(sender As Object, e As KeyPressEventArgs)
         If e.KeyChar = "0" Then            '_____ Cijfers _____
