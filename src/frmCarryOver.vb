@@ -114,14 +114,15 @@ Public Class frmCarryOver
         If Me.chkContCarryOver.Checked = False Then
             MainOptions.CarryOverInc = False
             MainOptions.CarryOverExpFix = False
-        Else
+        End If
 
             'Go through the datagridview dgvCarryOver and carry over the checked entries....
             If Me.dgvCarryOver.Rows.Count > 0 Then
                 For i_count = 0 To Me.dgvCarryOver.Rows.Count - 1
 
-                    ' A checked row is copied into the income or fixed-expense records; an
-                    ' unchecked row is removed from its carry-over table, so it stops recurring.
+                    ' A checked row is copied into the income or fixed-expense records; while
+                    ' carrying over goes on, an unchecked row is removed from its carry-over table,
+                    ' so it stops recurring.
                     If Me.dgvCarryOver.Item(1, i_count).Value = True Then
                         'Pick up income to be carried over
                         If Me.dgvCarryOver.Item(0, i_count).Value = "Inc" Or
@@ -174,7 +175,7 @@ Public Class frmCarryOver
 
                         End If
 
-                    Else
+                    ElseIf Me.chkContCarryOver.Checked Then
                         'Exclude fixed expenses and income from the carry over automatic table
                         If Me.dgvCarryOver.Item(0, i_count).Value = "Inc" Or
                                 Me.dgvCarryOver.Item(0, i_count).Value = "Ein" Then
@@ -218,8 +219,6 @@ Public Class frmCarryOver
 
                 Next
             End If
-
-        End If
 
         Me.Close()
 
