@@ -580,6 +580,7 @@ Public Class frmCarryOverManage
         Dim objGraphics As Graphics = dgvIncome.CreateGraphics()
         Dim dblMinWidthDate As Single = objGraphics.MeasureString("WWW", objFont).Width
         Dim dblMinWidthAmount As Single = objGraphics.MeasureString("WWW.WW", objFont).Width
+        objGraphics.Dispose()
 
         'Spaltenbreite setzen
         If dgvIncome.ColumnCount = 7 Then
@@ -800,27 +801,19 @@ Public Class frmCarryOverManage
 
     ''' <summary>
     ''' Opens the edit dialog for the selected entry, writes back the amount and interval, then
-    ''' rebuilds the view and restores the selection by row position.
+    ''' rebuilds the view and selects the edited entry again.
     ''' </summary>
     Private Sub Change_Item_CarryOver(ByRef Table As DataTable, ByRef TableView As DataTable, GridView As DataGridView)
 
         Dim objfrmCarryOverEdit As New frmCarryOverEdit
         Dim intCntR As Integer
-        Dim intViewCur As Integer = 0
         Dim intDataCur As Integer = 0
 
         'Checken, ob die Liste Einträge hat
         If GridView.RowCount > 0 And Not IsNothing(Table) Then
             If GridView.SelectedRows.Count > 0 Then
-                ' Remembers the position of the first selected grid row. The rebuilt view has the
-                ' same rows in source order, so this position can be selected again afterwards.
-                For intCntR = 0 To GridView.RowCount - 1
-                    If GridView.Rows(intCntR).Selected Then
-                        intViewCur = intCntR
-                        Exit For
-                    End If
-                Next
-
+                ' The rebuilt view has the rows in source order, so the source index is selected
+                ' again afterwards.
                 intDataCur = SelIdx_CarryOverManageTable(GridView, Table)
 
                 If intDataCur > -1 Then
@@ -857,11 +850,13 @@ Public Class frmCarryOverManage
                         GridView.Rows(intCntR).Selected = False
                     Next
 
-                    GridView.Rows(intViewCur).Selected = True
+                    GridView.Rows(intDataCur).Selected = True
 
                 End If
             End If
         End If
+
+        objfrmCarryOverEdit.Dispose()
 
     End Sub
 
