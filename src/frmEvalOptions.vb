@@ -363,7 +363,7 @@ Public Class frmEvalOptions
 
         'initialize all buttons
         For iButtons = 0 To UBound(ttpButtons)
-            ttpButtons(iButtons) = New ToolTip
+            ttpButtons(iButtons) = New ToolTip(Me.components)
         Next
 
         'select language
