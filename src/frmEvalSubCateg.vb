@@ -284,6 +284,7 @@ Public Class frmEvalSubCateg
             ' A hit with no matching name opens the evaluation options dialog, as does a click on
             ' empty space.
             If i > -1 Then
+                i = i Mod (UBound(GraphicOptions.ExpDistrColors, 1) + 1)
                 cdlEvalSubCateg.Color = GraphicOptions.ExpDistrColors(i)
                 cdlEvalSubCateg.ShowDialog()
                 GraphicOptions.ExpDistrColors(i) = cdlEvalSubCateg.Color
@@ -298,6 +299,7 @@ Public Class frmEvalSubCateg
             frmEvalOpt.StartPosition = FormStartPosition.CenterParent
             frmEvalOpt.ShowDialog()
         End If
+        frmEvalOpt.Dispose()
         ' Colours or options may have changed in either dialog, so legend and chart are always
         ' rebuilt.
         Call Show_LegendSubCateg(Sum_NameSubCateg, Sum_AmountSubCateg, dgvLegend)
@@ -422,6 +424,10 @@ Public Class frmEvalSubCateg
         Else
             Call Print_ColumnChart(e.Graphics, Sum_NameSubCateg, Sum_AmountSubCateg, GraphicOptions.ExpShadow, rectChart)
         End If
+        Brush_BackColor.Dispose()
+        Brush_FontColor.Dispose()
+        Font_Text.Dispose()
+        Pen_Border.Dispose()
 
     End Sub
     ''' ************************************************************************************************************
@@ -579,7 +585,7 @@ Public Class frmEvalSubCateg
             If UBound(SumExpSubCategName, 1) = UBound(SumExpSubCategAmount, 1) Then
                 For Rcounter = 0 To UBound(SumExpSubCategName, 1)
                     ' An amount of -1 or less is shown as "Error" and sets TotalAbs to -1.
-                    If SumExpSubCategAmount(Rcounter) > -1 Then TotalAbs += SumExpSubCategAmount(Rcounter) Else TotalAbs = -1
+                    If SumExpSubCategAmount(Rcounter) > -1 And TotalAbs > -1 Then TotalAbs += SumExpSubCategAmount(Rcounter) Else TotalAbs = -1
                 Next
                 '' Add spacer row at the beginning
                 SpacerRow = ShowTable.NewRow
@@ -709,6 +715,7 @@ Public Class frmEvalSubCateg
             '' show chart
             FormEvaluation.Draw_ColumnChart(gfxEvalSubCateg, Sum_NameSubCateg, Sum_AmountSubCateg, picEvalSubCateg, GraphicOptions.ExpShadow)
         End If
+        gfxEvalSubCateg.Dispose()
     End Sub
     ''' ************************************************************************************************************
     ''' <summary>
