@@ -238,6 +238,7 @@ Partial Public Class frmEvaluation
 					StartEndDateForm.ShowDialog()
 					StartDate = StartEndDateForm.ItemStartDate
 					EndDate = StartEndDateForm.ItemEndDate
+					StartEndDateForm.Dispose()
 					If GraphicOptions.LinkGraphToTable = True Then MainOptions.SelTimeFrame = 2
 				End If
 			End If
@@ -339,6 +340,7 @@ Partial Public Class frmEvaluation
 		NewForm.EvalName = EvalName
 		NewForm.StartPosition = FormStartPosition.CenterParent
 		NewForm.ShowDialog()
+		NewForm.Dispose()
 		
 		' Dates are pushed to FormMain after the options dialog even when nothing changed, and all
 		' three ledger tables are reshown.
@@ -455,6 +457,8 @@ Partial Public Class frmEvaluation
             End If
 
         End If
+
+        If g IsNot Nothing Then g.Dispose()
 
     End Sub
 
