@@ -77,9 +77,9 @@ Partial Public Class frmEvaluation
         End Select
 
         'DrawChart
-        If SumInc = -1 Or SumExpFix = -1 Or SumExpVar = -1 Then Exit Sub 'The month "-1" definies the annual overview
+        If SumInc = -1 Or SumExpFix = -1 Or SumExpVar = -1 Then GoTo CleanUp 'The month "-1" definies the annual overview
         ' With all sums zero, intMaxVal would be 0 and the profit branch would divide by it.
-        If SumInc = 0 And SumExpFix = 0 And SumExpVar = 0 Then Exit Sub
+        If SumInc = 0 And SumExpFix = 0 And SumExpVar = 0 Then GoTo CleanUp
 
         LinePen.Width = 0.0025 * intViewHeight
         ' The balance (income minus both expenses) takes part in the scale, so the fourth column
@@ -189,7 +189,10 @@ Partial Public Class frmEvaluation
         ' The Graphics passed in is disposed here, so the caller must not draw with it after this
         ' call.
         ChartGraphic.Dispose()
+CleanUp:
         LinePen.Dispose()
+        ShadowBrush.Dispose()
+        Font1.Dispose()
         TextBrush.Dispose()
         Col1Brush.Dispose()
         Col2Brush.Dispose()
