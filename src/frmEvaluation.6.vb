@@ -34,7 +34,7 @@ Partial Public Class frmEvaluation
         ' the bottom edge, so a tall box leaves empty space at the top.
         If picEval.Width > picEval.Height Then Pic_HeightRef = picEval.Height Else Pic_HeightRef = Pic_WidthRef
         ' A zero size would create a zero-sized font below, which the Font constructor rejects.
-        If Pic_HeightRef = 0 Or Pic_WidthRef = 0 Then Exit Sub
+        If Pic_HeightRef = 0 Or Pic_WidthRef = 0 Then DisposeAll(Pen, BlackBrush, ColIncome, ColExpFixed, ColExpVariable, ColShadow) : Exit Sub
         ' The font size is 2 % of the reference height so the text scales with the box.
         ActFont = New Font("Microsoft Sans Serif", Pic_HeightRef * 0.02)
 
@@ -240,6 +240,7 @@ Partial Public Class frmEvaluation
         ' Draw the x-axis
         ' ###############
         Graphic.DrawLine(Pen, Pic_WidthRef * 0.1F, picEval.Height - Pic_HeightRef * 0.1F, Pic_WidthRef * 0.9F, picEval.Height - Pic_HeightRef * 0.1F)
+        DisposeAll(Pen, BlackBrush, ColIncome, ColExpFixed, ColExpVariable, ColShadow, ActFont)
     End Sub
 #End Region
 
@@ -259,7 +260,7 @@ Partial Public Class frmEvaluation
         ' ########################################
         Pic_Width = PicBox.Width
         If PicBox.Width > PicBox.Height Then Pic_Height = PicBox.Height Else Pic_Height = Pic_Width
-        If Pic_Height = 0 Or Pic_Width = 0 Then Exit Sub
+        If Pic_Height = 0 Or Pic_Width = 0 Then DisposeAll(SolidBrush, ShadowBrush) : Exit Sub
         Shadowsize = Pic_Width * 0.05
 
         ' Draw the pies
@@ -267,7 +268,7 @@ Partial Public Class frmEvaluation
         If IsNothing(SumExpName) = False And IsNothing(SumExpAmount) = False And Pic_Width > 0 And Pic_Height > 0 Then
             If UBound(SumExpName) = UBound(SumExpAmount) Then
                 For ExpRow = 0 To UBound(SumExpName)
-                    If SumExpAmount(ExpRow) > -1 Then
+                    If SumExpAmount(ExpRow) > -1 And TotalAngle > -1 Then
                         TotalAngle = TotalAngle + SumExpAmount(ExpRow)
                     Else
                         TotalAngle = -1
@@ -306,6 +307,7 @@ Partial Public Class frmEvaluation
                 End If
             End If
         End If
+        DisposeAll(SolidBrush, ShadowBrush)
     End Sub
 #End Region
 
@@ -323,7 +325,7 @@ Partial Public Class frmEvaluation
         ' ########################################
         Pic_Width = PicBox.Width
         If PicBox.Width > PicBox.Height Then Pic_Height = PicBox.Height Else Pic_Height = Pic_Width
-        If Pic_Height = 0 Or Pic_Width = 0 Then Exit Sub
+        If Pic_Height = 0 Or Pic_Width = 0 Then DisposeAll(SolidBrush, ShadowBrush, BackgroundBrush, BlackBrush, Pen) : Exit Sub
         ShadowOffset = Pic_Width * 0.0125
         Pen.Width = Pic_Height * 0.0025
 
@@ -352,7 +354,7 @@ Partial Public Class frmEvaluation
                     ' The tallest bar reaches 0.8 of the reference height above the baseline,
                     ' which lies at 0.1 of the reference height from the bottom.
                     YPos = PicBox.Height - Pic_Height * 0.1 - SumExpAmount(ExpRow) / MaxVal * Pic_Height * 0.8
-                    If SumExpAmount(ExpRow) > -1 Then
+                    If SumExpAmount(ExpRow) > -1 And MaxVal > 0 Then
 
                         ' Draw the bar values (if enabled) in the diagram
                         ' ###############################################
@@ -365,7 +367,7 @@ Partial Public Class frmEvaluation
                                 Graphic.FillRectangle(BackgroundBrush, XPos + BarWidth / 2 - Graphic.MeasureString(Format(SumExpAmount(ExpRow), "0.00"), ActFont).Width / 2, YPos - Graphic.MeasureString("X", ActFont).Height * 1.3F, Graphic.MeasureString(Format(SumExpAmount(ExpRow), "0.00"), ActFont).Width, Graphic.MeasureString("X", ActFont).Height * 1.3F)
                                 Graphic.DrawString(Format(SumExpAmount(ExpRow), "0.00"), ActFont, BlackBrush, XPos + BarWidth / 2 - Graphic.MeasureString(Format(SumExpAmount(ExpRow), "0.00"), ActFont).Width / 2, YPos - Graphic.MeasureString("X", ActFont).Height * 1.3)
                             Else
-                                Graphic.FillRectangle(BackgroundBrush, XPos, YPos - Graphic.MeasureString("X", ActFont).Height * 1.3F, Graphic.MeasureString("X", ActFont).Width, Graphic.MeasureString("X", ActFont).Height * 1.3F)
+                                Graphic.FillRectangle(BackgroundBrush, XPos, YPos - Graphic.MeasureString("X", ActFont).Height * 1.3F, Graphic.MeasureString(Format(SumExpAmount(ExpRow), "0.00"), ActFont).Width, Graphic.MeasureString("X", ActFont).Height * 1.3F)
                                 Graphic.DrawString(Format(SumExpAmount(ExpRow), "0.00"), ActFont, BlackBrush, XPos, YPos - Graphic.MeasureString("X", ActFont).Height * 1.3)
                             End If
                         End If
@@ -384,6 +386,13 @@ Partial Public Class frmEvaluation
                 Graphic.DrawLine(Pen, 0.1F * Pic_Width, PicBox.Height - Pic_Height * 0.1F, Pic_Width - 0.1F * Pic_Width, PicBox.Height - Pic_Height * 0.1F)
             End If
         End If
+        DisposeAll(SolidBrush, ShadowBrush, BackgroundBrush, BlackBrush, Pen, ActFont)
+    End Sub
+
+    Private Shared Sub DisposeAll(ByVal ParamArray Items As IDisposable())
+        For Each Item As IDisposable In Items
+            If Item IsNot Nothing Then Item.Dispose()
+        Next Item
     End Sub
 #End Region
 #End Region
