@@ -49,7 +49,10 @@ Partial Public Class frmEvaluation
             GraphicSize = GraphicSizeX
         End If
         'If the graphic size is 0 do nothing
-        If GraphicSize = 0 Or GraphicSizeX = 0 Then Return
+        If GraphicSize = 0 Or GraphicSizeX = 0 Then
+            penAxis.Dispose() : penGridLines.Dispose() : brushTitle.Dispose() : penDevelopment.Dispose() : brushDevelopmentActual.Dispose()
+            Return
+        End If
         'Settings:
         Dim FontTitle As New Font("Microsoft Sans Serif", GraphicSize * 0.02)
         penAxis.Width = GraphicSize * 0.0025
@@ -179,6 +182,8 @@ Partial Public Class frmEvaluation
                                     Graphic.DrawLine(penDevelopment, ValueX - DistanceY, ValueY_Before, ValueX, ValueY)  'Draw line between the points
                                 End If
                                 ValueY_Before = ValueY
+                            Else
+                                ValueY_Before = -1
                             End If
                             ValueX = ValueX + DistanceY
                         Next
@@ -188,11 +193,17 @@ Partial Public Class frmEvaluation
         End If
 
 
+        penAxis.Dispose() : penGridLines.Dispose() : brushTitle.Dispose() : penDevelopment.Dispose() : brushDevelopmentActual.Dispose() : FontTitle.Dispose()
     End Sub
 
     Public Sub SetLanguageEvaluation()
         Dim i As Integer
-        ' New ToolTip objects are created on every call and the old references are dropped.
+        ' New ToolTip objects are created on every call and the old ones are disposed.
+        If Not IsNothing(ttpButtons) Then
+            For i = 0 To UBound(ttpButtons)
+                If Not IsNothing(ttpButtons(i)) Then ttpButtons(i).Dispose()
+            Next
+        End If
         Erase ttpButtons
         ReDim ttpButtons(6)
         For i = 0 To UBound(ttpButtons)
