@@ -137,7 +137,7 @@ Partial Public Class frmEvaluation
                     End If
                 End If
                 If TableName = "tabIncome" Then
-                    If Not IsNothing(Sum_ShowInc) Then
+                    If Not IsNothing(Sum_ShowInc) AndAlso Not IsNothing(ShowItem) Then
                         ' The stored flags are overwritten only when their length matches the
                         ' collected items. A different count leaves the stored array as it was.
                         If UBound(ShowItem) = UBound(Sum_ShowInc) Then
@@ -147,7 +147,7 @@ Partial Public Class frmEvaluation
                         End If
                     End If
                 ElseIf TableName = "tabExpFix" Then
-                    If Not IsNothing(Sum_ShowExpFix) Then
+                    If Not IsNothing(Sum_ShowExpFix) AndAlso Not IsNothing(ShowItem) Then
                         If UBound(ShowItem) = UBound(Sum_ShowExpFix) Then
                             For Inc = 0 To UBound(Sum_ShowExpFix) Step 1
                                 Sum_ShowExpFix(Inc) = ShowItem(Inc)
@@ -155,7 +155,7 @@ Partial Public Class frmEvaluation
                         End If
                     End If
                 ElseIf TableName = "tabExpVar" Then
-                    If Not IsNothing(Sum_ShowExpVar) Then
+                    If Not IsNothing(Sum_ShowExpVar) AndAlso Not IsNothing(ShowItem) Then
                         If UBound(ShowItem) = UBound(Sum_ShowExpVar) Then
                             For Inc = 0 To UBound(Sum_ShowExpVar) Step 1
                                 Sum_ShowExpVar(Inc) = ShowItem(Inc)
@@ -163,7 +163,7 @@ Partial Public Class frmEvaluation
                         End If
                     End If
                 ElseIf TableName = "tabExpAll" Then
-                    If Not IsNothing(Sum_ShowExpAll) Then
+                    If Not IsNothing(Sum_ShowExpAll) AndAlso Not IsNothing(ShowItem) Then
                         If UBound(ShowItem) = UBound(Sum_ShowExpAll) Then
                             For Inc = 0 To UBound(Sum_ShowExpAll) Step 1
                                 Sum_ShowExpAll(Inc) = ShowItem(Inc)
