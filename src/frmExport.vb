@@ -126,7 +126,7 @@ Public Class frmExport
     ''' label, the first prefix that with "www" reaches 198 px is shown, followed by "...".
     ''' </summary>
     Private Sub lblBackupPathValue_TextChanged(sender As Object, e As EventArgs) Handles lblBackupPathValue.TextChanged
-        Dim G As Graphics = lblBackupPathValue.CreateGraphics
+        Using G As Graphics = lblBackupPathValue.CreateGraphics
         Dim i As Integer
         Dim tempString As String = ""
         If G.MeasureString(lblBackupPathValue.Text, lblBackupPathValue.Font).Width > lblBackupPathValue.Width Then
@@ -136,6 +136,7 @@ Public Class frmExport
             Next
             lblBackupPathValue.Text = tempString + "..."
         End If
+        End Using
     End Sub
 
     'Auswahl des Backup Verzeichnisses
