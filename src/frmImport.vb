@@ -92,6 +92,7 @@ Public Class frmImport
 
             lblBackupPathValue.Text = CString & "..."
         End If
+        StringMeasure.Dispose()
     End Sub
 
     Private Sub btnBackupPath_Click(sender As Object, e As EventArgs) Handles btnBackupPath.Click
@@ -115,6 +116,7 @@ Public Class frmImport
             End If
             ' Rebuilds the grid from the (possibly new) backup path.
             Call Show_BackupImport()
+            Call Show_BackupCount()
         End If
     End Sub
 
@@ -207,6 +209,7 @@ Public Class frmImport
                     End If
                 Next
                 Call Show_BackupImport()
+                Call Show_BackupCount()
             End If
         End If
     End Sub
@@ -226,6 +229,7 @@ Public Class frmImport
 
             lblImportPathValue.Text = CString & "..."
         End If
+        StringMeasure.Dispose()
     End Sub
 
     ''' <summary>
@@ -338,9 +342,9 @@ Public Class frmImport
 
         Else
             If (lblImportPathValue.Text <> "") Then
-                ' The decision is made on the label text. A .hbb file is restored as a whole
+                ' The decision is made on the full chosen path. A .hbb file is restored as a whole
                 ' backup instead of being imported into one table.
-                If (lblImportPathValue.Text.Contains(".hbb")) Then 'Restore from Hbb file
+                If (ImportFileName.Contains(".hbb")) Then 'Restore from Hbb file
                     fsrcw.TableName = "Backup"
                     fsrcw.FileName = ImportFileName
                     fsrcw.ShowDialog()
@@ -382,6 +386,8 @@ Public Class frmImport
 
             End If
         End If
+        fsrcw.Dispose()
+        fsrc.Dispose()
     End Sub
 
     Private Sub SetLanguageImport()
@@ -906,7 +912,7 @@ Public Class frmImport
 
                 For j = 0 To UBound(DataTransferFileArray)
                     Try
-                        Dim DiBNr As New FileStream(DataTransferFileArray(j), FileMode.Open, FileAccess.Read)
+                        Using DiBNr As New FileStream(DataTransferFileArray(j), FileMode.Open, FileAccess.Read)
                         Dim DiZNr As New BinaryReader(DiBNr)
 
                         ' A .hbb file begins with a length-prefixed string holding its backup
@@ -920,6 +926,7 @@ Public Class frmImport
 
                         DataTransferTable.Rows.Add(DataTransferRow)
                         DiZNr.Close()
+                        End Using
                     Catch ex As Exception
                     End Try
                 Next
@@ -936,7 +943,7 @@ Public Class frmImport
 
                     For j = 0 To UBound(DataTransferFileArray)
                         Try
-                            Dim DiBNr As New FileStream(DataTransferFileArray(j), FileMode.Open, FileAccess.Read)
+                            Using DiBNr As New FileStream(DataTransferFileArray(j), FileMode.Open, FileAccess.Read)
                             Dim DiZNr As New BinaryReader(DiBNr)
 
                             DtTR = CDate(DiZNr.ReadString)
@@ -947,6 +954,7 @@ Public Class frmImport
 
                             DataTransferTable.Rows.Add(DataTransferRow)
                             DiZNr.Close()
+                            End Using
                         Catch ex As Exception
                         End Try
                     Next
@@ -961,6 +969,24 @@ Public Class frmImport
         dgvBackup.Columns(1).Width = 155
         ' Newest backup first.
         dgvBackup.Sort(dgvBackup.Columns(0), ListSortDirection.Descending)
+    End Sub
+
+    Private Sub Show_BackupCount()
+        Select Case MainOptions.Language
+            Case "Deutsch"
+                If dgvBackup.Rows.Count = 1 Then
+                    lblBackup.Text = CStr(dgvBackup.Rows.Count) & " Backup Datei gefunden"
+                Else
+                    lblBackup.Text = CStr(dgvBackup.Rows.Count) & " Backup Dateien gefunden"
+                End If
+            Case Else
+                If dgvBackup.Rows.Count = 1 Then
+                    lblBackup.Text = CStr(dgvBackup.Rows.Count) & " backup file found"
+                Else
+                    lblBackup.Text = CStr(dgvBackup.Rows.Count) & " backup files found"
+                End If
+        End Select
+        lblBackup.Left = dgvBackup.Right - lblBackup.Width
     End Sub
 
 End Class
