@@ -102,12 +102,14 @@ Public Class frmImportConfirm
 
         If Me.TableName = "Backup" Then
             Try
-                Dim fStreamBackup As New FileStream(Me.FileName, FileMode.Open, FileAccess.Read)
-                Dim fBackupRead As New BinaryReader(fStreamBackup)
-                ' The first string in the backup file is taken as its date and converted to Date
-                ' on assignment. A read or conversion failure only shows a message. sDate then
-                ' keeps its initial value and the dialog still opens.
-                sDate = fBackupRead.ReadString
+                Using fStreamBackup As New FileStream(Me.FileName, FileMode.Open, FileAccess.Read)
+                    Using fBackupRead As New BinaryReader(fStreamBackup)
+                        ' The first string in the backup file is taken as its date and converted to Date
+                        ' on assignment. A read or conversion failure only shows a message. sDate then
+                        ' keeps its initial value and the dialog still opens.
+                        sDate = fBackupRead.ReadString
+                    End Using
+                End Using
             Catch ex As Exception
                 Select Case MainOptions.Language
                     Case "Deutsch"
