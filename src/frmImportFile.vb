@@ -300,6 +300,7 @@ Public Class frmImportFile
                                         MsgBox("The field 'Amount' cannot be '<Nothing>'! Please select a field for import.", , mdlDataInOut.MsgTitle)
                                 End Select
                                 dgvFileFormat.Rows(I).Cells(0).Selected = True
+                                Cancel = True
                                 ' Returning here skips Me.Close, so the form stays open for the
                                 ' user to pick an Amount field. This is the only path through this
                                 ' handler that does not close the form.
@@ -558,6 +559,8 @@ Public Class frmImportFile
             ' Any failure here, such as a missing or locked file, is shown to the user and the
             ' function returns False, the same result as a file without a delimiter.
             MsgBox(ex.Message, , mdlDataInOut.MsgTitle)
+        Finally
+            If Not IsNothing(File) Then File.Close()
         End Try
     End Function
 End Class
