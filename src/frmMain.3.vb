@@ -47,6 +47,7 @@ Partial Public Class frmMain
     Private Sub btnInfo_Click(sender As Object, e As EventArgs) Handles btnInfo.Click
         Dim i As New frmInfo
         i.ShowDialog()
+        i.Dispose()
     End Sub
 
     Private Sub dtpDate_ValueChanged(sender As Object, e As EventArgs) Handles dtpDate.ValueChanged
@@ -95,6 +96,7 @@ Partial Public Class frmMain
 
                     MainStartDate = i.ItemStartDate
                     MainEndDate = i.ItemEndDate
+                    i.Dispose()
                     MainOptions.SelTimeFrame = 2    ' change selcted time frame to "month"
                 End If
             End If
