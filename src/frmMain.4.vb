@@ -15,7 +15,7 @@ Partial Public Class frmMain
             ' Amounts that round to 0.00, such as 0.004, are not added, yet the inputs below are
             ' still cleared. Text that cannot be converted to Single raises an exception here,
             ' before anything has changed.
-            If Format(CType(txtNewItemAmount.Text, Single), "0.00") <> "0.00" Then
+            If Format(CType(txtNewItemAmount.Text, Single), "0.00") <> Format(0.0F, "0.00") Then
                 If rdbIncome.Checked Then
                     'Berechne die Spaltenbreiten in Prozent
                     MainOptions.ColWidthInc_Categ = CSng(dgvIncome.Columns(1).Width / dgvIncome.Size.Width)
