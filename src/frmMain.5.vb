@@ -176,6 +176,9 @@ Partial Public Class frmMain
             Open_Options(SetOptions)
         End If
 
+        frmEditRewPoints.Dispose()
+        SetOptions.Dispose()
+
     End Sub
 
     Private Sub dgvRewPoints_MouseMove(sender As Object, e As MouseEventArgs) Handles dgvRewPoints.MouseMove
