@@ -12,6 +12,11 @@ Partial Public Class frmMain
         Dim sngFullVersionPrice As Single = -1
 
         'Tooltips definieren:
+        If Not IsNothing(ttpButtons) Then
+            For iLoop = 0 To UBound(ttpButtons)
+                If Not IsNothing(ttpButtons(iLoop)) Then ttpButtons(iLoop).Dispose()
+            Next
+        End If
         ReDim ttpButtons(17)
         ' ReDim replaces the array, so every call creates 18 new ToolTip objects for indices 0 to
         ' 17.
