@@ -362,6 +362,7 @@ Partial Public Class frmMain
 
         SizeCurr = FontGraphics.MeasureString("WWW", Font).Width
         SizeAmount = FontGraphics.MeasureString("WWW.WW", Font).Width
+        FontGraphics.Dispose()
 
         '   ---  Income  ---
         If dgvIncome.ColumnCount = 7 Then '   Entpricht Not Nothing
