@@ -126,6 +126,7 @@ Partial Public Class frmMain
                 LabelRem.Text = LabelRem.Text.Substring(SepPosition + 1)
             End If
         End If
+        tmpGraphics.Dispose()
 
     End Sub
 #End Region
@@ -337,6 +338,7 @@ Partial Public Class frmMain
                     Table.Rows(SelInFocus).Item(4) = tmpEdit.ItemDate
                     Table.Rows(SelInFocus).Item(5) = tmpEdit.ItemAmount
                     Table.Rows(SelInFocus).Item(6) = tmpEdit.ItemCurrency
+                    tmpEdit.Dispose()
 
                     ' *** Update table (table view), Grid and Select row associated with selected item (line)
                     Call Show_Table(Table, TableView, GridView)
