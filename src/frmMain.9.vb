@@ -85,7 +85,7 @@ Partial Public Class frmMain
                     NewRow(1) = TableRewPoints.Rows(RowIDX)(2) 'Add balance to new view table
                     ' Line breaks in the link become spaces so each link fits on one grid line.
                     Link = Replace(CStr(TableRewPoints.Rows(RowIDX).Item(3)), vbNewLine, " ")
-                    Link = Replace(Link, vbNewLine, " ")
+                    Link = Replace(Replace(Link, vbCr, " "), vbLf, " ")
                     NewRow(2) = Link 'Add link to new view table
                     TableRewPointsView.Rows.Add(NewRow)
                 Next
@@ -385,6 +385,7 @@ Partial Public Class frmMain
                 End If
             End If
         End If
+        EditCarryOver.Dispose()
     End Sub
 
     Public Sub SetFullVersion_Main()
