@@ -166,7 +166,7 @@ Public Class frmOptions
         End If
 
         'Währung überprüfen und ggf. Meldung anzeigen
-        If cmbCurrCurrency.SelectedIndex <= UBound(Currencies) Then
+        If Not IsNothing(Currencies) AndAlso cmbCurrCurrency.SelectedIndex > -1 AndAlso cmbCurrCurrency.SelectedIndex <= UBound(Currencies) Then
             TempOptions.DefCurr.Name = CStr(cmbCurrCurrency.SelectedItem)
             ' The book's base currency always gets factor 1, whatever rate mode is chosen.
             If TempOptions.DefCurr.Name = MainOptions.BaseCurr.Name Then
@@ -177,7 +177,7 @@ Public Class frmOptions
                     TempOptions.DefCurr.Factor = Currencies(cmbCurrCurrency.SelectedIndex).Factor
                     TempOptions.DefCurr.CurrencyDate = Currencies(cmbCurrCurrency.SelectedIndex).CurrencyDate
                 Else
-                    If txtCurFixExchRate.Text <> "" Then
+                    If IsNumeric(txtCurFixExchRate.Text) Then
                         ' CSng reads the text in the current culture, so the decimal separator
                         ' must match the one Format wrote. Example: 1,2345 with German settings.
                         TempOptions.DefCurr.Factor = CSng(txtCurFixExchRate.Text)
@@ -663,7 +663,7 @@ Public Class frmOptions
 
     Private Sub cmbCurrCurrency_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbCurrCurrency.SelectedIndexChanged
 
-        If cmbCurrCurrency.SelectedIndex <= UBound(Currencies) Then
+        If Not IsNothing(Currencies) AndAlso cmbCurrCurrency.SelectedIndex > -1 AndAlso cmbCurrCurrency.SelectedIndex <= UBound(Currencies) Then
             lblCurrExchRate.Text = ""
             ' For the base currency no rate applies, so all rate controls are greyed out.
             ' Otherwise only the controls of the chosen mode are enabled.
@@ -786,15 +786,17 @@ Public Class frmOptions
                 dlgRewPointAcc.ItemRemarks = CStr(TempTableRewPoints.Rows(lstRewAccounts.SelectedIndex).Item(4))
                 dlgRewPointAcc.ItemSelIdx = -1
                 dlgRewPointAcc.ShowDialog()
-                ' The values from the dialog are written back and the row is stamped with today's
-                ' date.
-                TempTableRewPoints.Rows(lstRewAccounts.SelectedIndex).Item(0) = dlgRewPointAcc.ItemName
-                TempTableRewPoints.Rows(lstRewAccounts.SelectedIndex).Item(1) = Today
-                TempTableRewPoints.Rows(lstRewAccounts.SelectedIndex).Item(3) = dlgRewPointAcc.ItemLink
-                TempTableRewPoints.Rows(lstRewAccounts.SelectedIndex).Item(4) = dlgRewPointAcc.ItemRemarks
-                ' Called by hand because the selected index does not change, so the event would
-                ' not fire to refresh the link, remarks and date labels.
-                lstRewAccounts_SelectedIndexChanged(sender, e)
+                ' When the dialog was saved, its values are written back and the row is stamped
+                ' with today's date.
+                If dlgRewPointAcc.FormSave Then
+                    TempTableRewPoints.Rows(lstRewAccounts.SelectedIndex).Item(0) = dlgRewPointAcc.ItemName
+                    TempTableRewPoints.Rows(lstRewAccounts.SelectedIndex).Item(1) = Today
+                    TempTableRewPoints.Rows(lstRewAccounts.SelectedIndex).Item(3) = dlgRewPointAcc.ItemLink
+                    TempTableRewPoints.Rows(lstRewAccounts.SelectedIndex).Item(4) = dlgRewPointAcc.ItemRemarks
+                    ' Called by hand because the selected index does not change, so the event would
+                    ' not fire to refresh the link, remarks and date labels.
+                    lstRewAccounts_SelectedIndexChanged(sender, e)
+                End If
             End If
         End If
 
@@ -891,7 +893,7 @@ Public Class frmOptions
         'Erstelle Tooltips
         ReDim ttpButtons(15)
         For i As Integer = 0 To UBound(ttpButtons)
-            ttpButtons(i) = New ToolTip
+            ttpButtons(i) = New ToolTip(Me.components)
         Next
 
         cmbGenLanguage.Items.Clear()
@@ -1109,6 +1111,7 @@ Public Class frmOptions
         OptionTarget.CurrentExchRate = OptionSource.CurrentExchRate
         OptionTarget.DefCurr.Name = OptionSource.DefCurr.Name
         OptionTarget.DefCurr.Factor = OptionSource.DefCurr.Factor
+        OptionTarget.DefCurr.CurrencyDate = OptionSource.DefCurr.CurrencyDate
         OptionTarget.ShowRewardPoints = OptionSource.ShowRewardPoints
 
     End Sub
@@ -1536,7 +1539,7 @@ Public Class frmOptions
 
         If Not IsNothing(KategTyp) Then
             For I = 0 To UBound(KategTyp)
-                If UBound(KategTyp(I).SubCateg) > 0 Then
+                If UBound(KategTyp(I).SubCateg) > 0 And UBound(KategTyp(I).SubCateg) = lstSubCateg.Items.Count Then
                     For J = 0 To UBound(KategTyp(I).SubCateg) - 1
                         If KategTyp(I).SubCateg(J) = lstSubCateg.Items(J) Then
                             Found = True
