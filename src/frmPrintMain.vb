@@ -772,7 +772,7 @@ Public Class frmPrintMain
     ''' </summary>
     Private Sub pdcPrintMain_PrintPage(sender As Object, e As PrintPageEventArgs) Handles pdcPrintMain.PrintPage
         Dim Tmp As Single = 0 'Temporary variable
-        Dim PrintPen As Pen = New Pen(Color.Black) 'Pen used for printing shading of header
+        Dim PrintPen As Pen = Pens.Black 'Pen used for printing shading of header
         Dim HeadText As String = "" 'Text used for print-out in Head-shading
         SetPrintUnits(e.Graphics)
 
@@ -870,16 +870,16 @@ Public Class frmPrintMain
                 HeadText = "Zusammenfassung für " & StartDate & " - " & EndDate
                 ' Page counts from 0, so the printed number is Page + 1. It is drawn below
                 ' PrintFrame_TablePageX.Bottom.
-                e.Graphics.DrawString("Seite " & CStr(Page + 1.0), PrintFontSmall, Brushes.Black, PrintBorderLeft, PrintFrame_TablePageX.Bottom + 0.02 * Me.Height)
+                e.Graphics.DrawString("Seite " & CStr(Page + 1.0), PrintFontSmall, Brushes.Black, PrintBorderLeft, PrintFrame_TablePageX.Bottom + 0.02 * PrintHeight)
             Case "English"
                 HeadText = "Overview of " & StartDate & " - " & EndDate
-                e.Graphics.DrawString("Page " & CStr(Page + 1.0), PrintFontSmall, Brushes.Black, PrintBorderLeft, PrintFrame_TablePageX.Bottom + 0.02 * Me.Height)
+                e.Graphics.DrawString("Page " & CStr(Page + 1.0), PrintFontSmall, Brushes.Black, PrintBorderLeft, PrintFrame_TablePageX.Bottom + 0.02 * PrintHeight)
             Case "Espanol"
                 HeadText = "Vista general de " & StartDate & " - " & EndDate
-                e.Graphics.DrawString("Página " & CStr(Page + 1.0), PrintFontSmall, Brushes.Black, PrintBorderLeft, PrintFrame_TablePageX.Bottom + 0.02 * Me.Height)
+                e.Graphics.DrawString("Página " & CStr(Page + 1.0), PrintFontSmall, Brushes.Black, PrintBorderLeft, PrintFrame_TablePageX.Bottom + 0.02 * PrintHeight)
             Case Else
                 HeadText = "Overview of " & StartDate & " - " & EndDate
-                e.Graphics.DrawString("Seite " & CStr(Page + 1.0), PrintFontSmall, Brushes.Black, PrintBorderLeft, PrintFrame_TablePageX.Bottom + 0.02 * Me.Height)
+                e.Graphics.DrawString("Page " & CStr(Page + 1.0), PrintFontSmall, Brushes.Black, PrintBorderLeft, PrintFrame_TablePageX.Bottom + 0.02 * PrintHeight)
         End Select
         ' Centred horizontally by subtracting half the measured text width from the bar centre,
         ' and vertically by subtracting half a character height.
@@ -1252,7 +1252,7 @@ Public Class frmPrintMain
     ''' right-aligned at 80% of the frame width, and the currency starts at 85%.
     ''' </summary>
     Private Sub Print_OverView(ByRef Graphic As Graphics)
-        Dim PrintPen As Pen = New Pen(Color.Black) 'Pen used for printing shading of header
+        Dim PrintPen As Pen = Pens.Black 'Pen used for printing shading of header
         Dim Text(6) As String
 
 
@@ -1372,7 +1372,7 @@ Public Class frmPrintMain
                 Graphic.DrawString(Format(EvalSumInc - (EvalSumExpFix + EvalSumExpVar), "0.00"), PrintFont_Bold, Brushes.Red, Tmp, Spot)
             End If
         Else
-            Tmp = PrintFrame_Overview.Left + 0.8 * PrintFrame_Overview.Width - Graphic.MeasureString(Text(6), PrintFont).Width
+            Tmp = PrintFrame_Overview.Left + 0.8 * PrintFrame_Overview.Width - Graphic.MeasureString(Text(6), PrintFont_Bold).Width
             Graphic.DrawString(Text(6), PrintFont_Bold, Brushes.Black, Tmp, Spot)
         End If
         Tmp = PrintFrame_Overview.Left + 0.85 * PrintFrame_Overview.Width
@@ -1387,7 +1387,7 @@ Public Class frmPrintMain
     ''' only after the last row of the last table.
     ''' </summary>
     Private Sub Print_TabSummary(ByRef Graphic As Graphics, ByRef Finished As Boolean)
-        Dim PrintPen As Pen = New Pen(Color.Black) 'Pen used for printing row and column lines
+        Dim PrintPen As Pen = Pens.Black 'Pen used for printing row and column lines
         Dim ArrSize As Integer = 0
         Dim TmpText(0) As String
         Dim TmpNumber(0) As Single
@@ -1565,7 +1565,7 @@ Public Class frmPrintMain
     Private Sub Print_TabTotal(ByRef Graphic As Graphics, ByRef Finished As Boolean, ByVal sender As Object, ByVal e As PrintPageEventArgs)
         Dim DatViews(2) As DataView
         Dim Spot As Single
-        Dim PrintPen As Pen = New Pen(Color.Black) 'Pen used for printing shading of header
+        Dim PrintPen As Pen = Pens.Black 'Pen used for printing shading of header
         Dim TmpSpot As Single
         Dim Row() As String
 
@@ -1619,10 +1619,15 @@ Public Class frmPrintMain
         'Sort table
         If cmbTableSort.SelectedIndex = 0 Then 'As in main view
             Try
-                ' If a grid has no sorted column, the exception ends this block and the views
-                ' after it stay unsorted.
+                ' If a grid has no sorted column, only its own view stays unsorted.
                 DatViews(0).Sort = FormMain.dgvIncome.SortedColumn.Name
+            Catch ex As Exception
+            End Try
+            Try
                 DatViews(1).Sort = FormMain.dgvExpFix.SortedColumn.Name
+            Catch ex As Exception
+            End Try
+            Try
                 DatViews(2).Sort = FormMain.dgvExpVar.SortedColumn.Name
             Catch ex As Exception
             End Try
@@ -1856,6 +1861,9 @@ Public Class frmPrintMain
             X_Tmp = X_Tmp + ColWidth(m)
         Next
         Y_Start = Y_Start + RowHeight
+        SolidBrushTmp.Dispose()
+        SolidBrushBlack.Dispose()
+        PrintPen.Dispose()
     End Sub
 
     ''' <summary>
@@ -1873,6 +1881,7 @@ Public Class frmPrintMain
         Dim Side As Integer, CharPosn As Integer
         For Side = 0 To UBound(Data)
             CharPosn = 1
+            Posn = 0
             AddHeight = 0
             Text = ""
             Do
