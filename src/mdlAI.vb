@@ -120,8 +120,9 @@ Module mdlAI
         ' Larger counts set only LastCount and leave SelIdx as it was.
         If RelNr > 0 Then
             If MainOptions.Language = "Deutsch" Then
-                ' The first unit fragment found decides, in the order "ta", "wo", "mo", "j", "qu".
-                If Input.ToLower.Contains("ta") Then
+                ' The first unit fragment found decides, in the order "ta", "wo", "mo", "j", "qu";
+                ' a quarter word is never read as days.
+                If Input.ToLower.Contains("ta") And Not Input.ToLower.Contains("qu") Then
                     If RelNr <= 1 Then
                         Suggest_TimeFrame = "gewählter Tag..."
                         LastCount = 1
@@ -823,7 +824,7 @@ Module mdlAI
             NrAll = 13
         ElseIf InputString.ToLower.Contains("twe") Or InputString.ToLower.Contains("zwö") Then
             NrAll = 12
-        ElseIf InputString.ToLower.Contains("ele") Or InputString.ToLower.Contains("elf") Then
+        ElseIf InputString.ToLower.Contains("elev") Or InputString.ToLower.Contains("elf") Then
             NrAll = 11
         ElseIf InputString.ToLower.Contains("ten") Or InputString.ToLower.Contains("zeh") Then
             NrAll = 10
