@@ -93,7 +93,7 @@ Module mdlCalculation
 
                     If neu Then
                         'Kategorie noch nicht vorhanden, also Platz dafür bereitmachen
-                        If Summe_Betrag(0) = Nothing Then
+                        If Summe_Name(0) Is Nothing And Summe_Betrag(0) = 0 Then
                             ReDim Summe_Name(0)
                             ReDim Summe_Betrag(0)
                         Else
