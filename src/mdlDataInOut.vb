@@ -369,7 +369,7 @@ Module mdlDataInOut
                     MainOptions.BaseCurr.Name = "CAD"
                 Case "en-US"
                     MainOptions.BaseCurr.Name = "USD"
-                Case "en-UK"
+                Case "en-GB"
                     MainOptions.BaseCurr.Name = "GBP"
                 Case "en-AU"
                     MainOptions.BaseCurr.Name = "AUD"
@@ -550,7 +550,7 @@ Module mdlDataInOut
         TempIncome.Columns(3).DataType = GetType(System.DateTime)
         TempIncome.Columns(4).DataType = GetType(System.Double)
         TempExpFix.Columns(0).DataType = GetType(System.Int64)
-        TempExpFix.Columns(4).DataType = GetType(System.DateTime)
+        TempExpFix.Columns(3).DataType = GetType(System.DateTime)
         TempExpFix.Columns(4).DataType = GetType(System.Double)
         TempExpVar.Columns(0).DataType = GetType(System.Int64)
         TempExpVar.Columns(3).DataType = GetType(System.DateTime)
@@ -752,7 +752,7 @@ Module mdlDataInOut
         'Now try to read in the values from the XML-file
         'Try reading the ReadIn file
         Try
-            Dim MyXmlReader As XmlReader = XmlReader.Create(Url)
+            Using MyXmlReader As XmlReader = XmlReader.Create(Url)
             'Move to the current data node
             MyXmlReader.MoveToContent()
             'Read lines from the Xml-object
@@ -818,6 +818,7 @@ Module mdlDataInOut
                 'Now save the currencies we just read in where the names match (This makes it compatible to new Currencies)
                 TransferCurr(Currencies, TempCurr)
             End If
+            End Using
         Catch ex As Exception
             'Nothing to do here
         End Try
@@ -1129,12 +1130,13 @@ Module mdlDataInOut
         Dim Path As String = HomePath & "Currencies.csv"
 
         Dim i As Integer = 0, Zeile As String = ""
+        Dim WriteBin As StreamWriter = Nothing
 
         If IsNothing(Currencies) = False Then
             Try
                 'Open the file for writing
                 Dim FStream As New FileStream(Path, FileMode.Create, FileAccess.Write)
-                Dim WriteBin As New StreamWriter(FStream, System.Text.Encoding.UTF8)
+                WriteBin = New StreamWriter(FStream, System.Text.Encoding.UTF8)
                 'Now write out the currency array to the file
                 For i = 0 To UBound(Currencies)
                     Zeile = Currencies(i).Name & ";" & CStr(Currencies(i).Factor) & ";" & CStr(Currencies(i).CurrencyDate)
@@ -1143,6 +1145,10 @@ Module mdlDataInOut
                 'Close the streams
                 WriteBin.Close()
             Catch ex As Exception
+                Try
+                    If WriteBin IsNot Nothing Then WriteBin.Close()
+                Catch
+                End Try
                 MessageBox.Show(ex.Message, MsgTitle)
             End Try
         End If
@@ -1175,9 +1181,9 @@ Module mdlDataInOut
                     BinWriter.Write(Category(i).SubCateg(ii))
                 Next
             Next
-            'Close the stream
-            BinWriter.Close()
         End If
+        'Close the stream
+        BinWriter.Close()
 
     End Sub
 
@@ -1282,7 +1288,7 @@ Module mdlDataInOut
                 BinReader.Close()
             End Try
         Catch ex As Exception
-
+            If File.Exists(Path) Then MsgBox(ex.Message, 0 + 0, MsgTitle)
         End Try
 
     End Sub
@@ -1403,12 +1409,13 @@ Module mdlDataInOut
 
         Dim FeldCount As Integer = 0, FeldCount2 As Integer = 0, Zeile As String = ""
         Dim TempField As String = ""
+        Dim WriteBin As StreamWriter = Nothing
 
         IsError = False
         'Write table header
         Try
             Dim FStream As New FileStream(Path, FileMode.Create, FileAccess.Write)
-            Dim WriteBin As New StreamWriter(FStream, System.Text.Encoding.UTF8)
+            WriteBin = New StreamWriter(FStream, System.Text.Encoding.UTF8)
             If ExportTable IsNot Nothing Then
                 If ExportTable.Columns.Count > 0 Then
 
@@ -1446,7 +1453,11 @@ Module mdlDataInOut
                                 Next
                             End If
                             'Write the last field of the data record
-                            TempField = Replace(CStr(ExportTable.Rows(FeldCount)(ExportTable.Columns.Count - 1)), vbNewLine, "<br>")
+                            If IsDBNull(ExportTable.Rows(FeldCount)(ExportTable.Columns.Count - 1)) = False Then
+                                TempField = Replace(CStr(ExportTable.Rows(FeldCount)(ExportTable.Columns.Count - 1)), vbNewLine, "<br>")
+                            Else
+                                TempField = ""
+                            End If
                             TempField = Replace(TempField, vbLf, "<br>")
                             'Replace separate character
                             If (IsNumeric(TempField) = True) And (Delim = ",") Then
@@ -1464,6 +1475,10 @@ Module mdlDataInOut
             End If
             WriteBin.Close()
         Catch ex As Exception
+            Try
+                If WriteBin IsNot Nothing Then WriteBin.Close()
+            Catch
+            End Try
             MessageBox.Show(ex.Message, MsgTitle)
             IsError = True
             Exit Sub
@@ -1474,6 +1489,7 @@ Module mdlDataInOut
     Public Sub Write_HTML(ByRef ExportTable As DataTable, Path As String, ByRef IsError As Boolean)
 
         Dim FeldCount As Integer = 0, Zeile As String = ""
+        Dim WriteBin As StreamWriter = Nothing
 
         IsError = False
 
@@ -1481,7 +1497,7 @@ Module mdlDataInOut
         Try
             'Make stream
             Dim FStream As New FileStream(Path, FileMode.Create, FileAccess.Write)
-            Dim WriteBin As New StreamWriter(FStream, System.Text.Encoding.UTF8)
+            WriteBin = New StreamWriter(FStream, System.Text.Encoding.UTF8)
             If ExportTable IsNot Nothing Then
 
                 'Write HTML page header
@@ -1525,6 +1541,10 @@ Module mdlDataInOut
             End If
             WriteBin.Close()
         Catch ex As Exception
+            Try
+                If WriteBin IsNot Nothing Then WriteBin.Close()
+            Catch
+            End Try
             MessageBox.Show(ex.Message, MsgTitle)
             IsError = True
             Exit Sub
