@@ -18,6 +18,7 @@ Module mdlMiscFunctions
             ' DataTable.Clone copies columns and constraints but no rows, so the values are copied
             ' below, column by column.
             Table2 = Table1.Clone
+            Table2.TableName = TableName
 
             If Table1.Rows.Count > 0 Then
                 For Wort = 0 To Table1.Rows.Count - 1
@@ -155,7 +156,7 @@ Module mdlMiscFunctions
                                 ' Line breaks in remarks become spaces so that each booking stays
                                 ' on one grid line.
                                 TempStr = Replace(Table.Rows(Zeile)(3), vbNewLine, " ") ' replace line breaks with spaces
-                                TempStr = Replace(TempStr, Chr(13) & Chr(10), " ") ' replace line breaks with spaces
+                                TempStr = Replace(TempStr, Chr(10), " ") ' replace line breaks with spaces
                                 NewRow(3) = TempStr  ' transfer remarks
                                 NewRow(4) = Table.Rows(Zeile)(4) ' transfer date
                                 NewRow(5) = Table.Rows(Zeile)(5) ' transfer amount
@@ -164,7 +165,7 @@ Module mdlMiscFunctions
                                 NewRow(0) = Table.Rows(Zeile)(1)  ' transfer category
                                 NewRow(1) = Table.Rows(Zeile)(2)  ' transfer sub category
                                 TempStr = Replace(Table.Rows(Zeile)(3), vbNewLine, " ") ' replace line breaks with spaces
-                                TempStr = Replace(TempStr, Chr(13) & Chr(10), " ") ' replace line breaks with spaces
+                                TempStr = Replace(TempStr, Chr(10), " ") ' replace line breaks with spaces
                                 NewRow(2) = TempStr  ' transfer remarks
                                 NewRow(3) = Table.Rows(Zeile)(4) ' transfer date
                                 NewRow(4) = Table.Rows(Zeile)(5) ' transfer amount
@@ -323,7 +324,7 @@ Module mdlMiscFunctions
                     If ZeileMonth > -1 Then  ' Month and year already exist => add sum
                         ' Once a month holds a booking that could not be converted, its sum is set
                         ' to -1.
-                        If TempSum = -1 Then ' transferred value could not be converted correctly => set TableMonthlyDistr value to -1
+                        If TempSum = -1 Or TableMonthlyDistr.Rows(ZeileMonth)(2) = -1 Then ' transferred value could not be converted correctly => set TableMonthlyDistr value to -1
                             TableMonthlyDistr.Rows(ZeileMonth)(2) = -1
                         Else
                             TableMonthlyDistr.Rows(ZeileMonth)(2) = TableMonthlyDistr.Rows(ZeileMonth)(2) + TempSum
