@@ -169,6 +169,7 @@ Module mdlPrintFunctions
         Brush_Schatten = New SolidBrush(Drawing.Color.Gray)
         Brush_Black = New SolidBrush(Drawing.Color.Black)
         DrawPen = New Pen(Drawing.Color.DarkGray)
+        Try
 
         Shadow_Width = CSng(0.0125 * RectChart.Width)
         Bar_Width = 0.16F
@@ -297,6 +298,15 @@ Module mdlPrintFunctions
 
             Graphic.DrawLine(DrawPen, CSng(RectChart.Left + Border_Width * RectChart.Width), CSng(RectChart.Top + RectChart.Height - RectChart.Height * 0.1), CSng(RectChart.Left + RectChart.Width - Border_Width * RectChart.Width), CSng(RectChart.Top + RectChart.Height - RectChart.Height * 0.1))
         End If
+        Finally
+            Brush_Einn.Dispose()
+            Brush_Aus_Fix.Dispose()
+            Brush_Aus_Var.Dispose()
+            Brush_Neg_Wert.Dispose()
+            Brush_Schatten.Dispose()
+            Brush_Black.Dispose()
+            DrawPen.Dispose()
+        End Try
     End Sub
 
 
@@ -512,6 +522,7 @@ Module mdlPrintFunctions
         Dim ValueText As String = ""
         Dim Font_XSmall As Font
         Dim SumExp_VisibleNumber As Integer = 0
+        Try
 
 
         'Prüfe, ob Arrays befüllt sind
@@ -529,7 +540,7 @@ Module mdlPrintFunctions
                     If SumExpShow(iIndex1) = True Then SumExp_VisibleNumber = SumExp_VisibleNumber + 1
                 Next
             Else
-                SumExp_VisibleNumber = UBound(SumExpName)
+                SumExp_VisibleNumber = UBound(SumExpName) + 1
             End If
 
             'Schriftgröße in abhängigkeit von Anzahl der Legendeneinträge
@@ -634,7 +645,11 @@ Module mdlPrintFunctions
                 End If
                 iColorIndex += 1
             Next
+            Font_XSmall.Dispose()
         End If
+        Finally
+            Brush_Legend.Dispose()
+        End Try
     End Sub
 
     Public Sub Print_PieChart(ByRef Graphic As Graphics, ByVal SumExpName() As String, ByVal SumExpAmount() As Double, ByVal Shadow As Boolean, ByRef RectChart As Rectangle)
@@ -654,6 +669,7 @@ Module mdlPrintFunctions
                     sum_SumExpAmount += CSng(SumExpAmount(iIndex1))
                 Else
                     sum_SumExpAmount = -1
+                    Exit For
                 End If
             Next
             If sum_SumExpAmount > -1 Then
@@ -729,16 +745,16 @@ Module mdlPrintFunctions
                 ' above the baseline at 90%.
                 cYPos = CSng(RectChart.Top + (RectChart.Height * 0.9) - ((SumExpAmount(iIndex1) / MaxValue) * RectChart.Height * 0.8))
                 'Prüfe, ob Wert größer 0 ist
-                If SumExpAmount(iIndex1) > -1 Then
+                If SumExpAmount(iIndex1) > -1 And MaxValue > 0 Then
                     If GraphicOptions.ExpShowValues Then
                         ' A value wider than its bar is left-aligned at the bar's left edge
-                        ' instead of centred. Its background then covers only one character width.
+                        ' instead of centred.
                         If Graphic.MeasureString(Format(SumExpAmount(iIndex1), "0.00"), Font_ValueText).Width <= VarBarWidth Then  'Normaldarstellung
                             'Zeichne Hintergrund und Wert (Zentriert)
                             Graphic.FillRectangle(Brush_ExpAmountBackground, CSng(cXPos + (VarBarWidth / 2) - (Graphic.MeasureString(Format(SumExpAmount(iIndex1), "0.00"), Font_ValueText).Width / 2)), CSng(cYPos - (Graphic.MeasureString("X", Font_ValueText).Height * 1.3)), CSng(Graphic.MeasureString(Format(SumExpAmount(iIndex1), "0.00"), Font_ValueText).Width), CSng(Graphic.MeasureString("X", Font_ValueText).Height * 1.3))
                             Graphic.DrawString(Format(SumExpAmount(iIndex1), "0.00"), Font_ValueText, Brush_ValueText, CSng(cXPos + (VarBarWidth / 2) - (Graphic.MeasureString(Format(SumExpAmount(iIndex1), "0.00"), Font_ValueText).Width / 2)), CSng(cYPos - (Graphic.MeasureString("X", Font_ValueText).Height * 1.3)))
                         Else                                                                              'Ausnahmedarstellung
-                            Graphic.FillRectangle(Brush_ExpAmountBackground, cXPos, CSng(cYPos - (Graphic.MeasureString("X", Font_ValueText).Height * 1.3)), CSng(Graphic.MeasureString("X", Font_ValueText).Width), CSng(Graphic.MeasureString("X", Font_ValueText).Height * 1.3))
+                            Graphic.FillRectangle(Brush_ExpAmountBackground, cXPos, CSng(cYPos - (Graphic.MeasureString("X", Font_ValueText).Height * 1.3)), CSng(Graphic.MeasureString(Format(SumExpAmount(iIndex1), "0.00"), Font_ValueText).Width), CSng(Graphic.MeasureString("X", Font_ValueText).Height * 1.3))
                             Graphic.DrawString(Format(SumExpAmount(iIndex1), "0.00"), Font_ValueText, Brush_ValueText, cXPos, CSng(cYPos - (Graphic.MeasureString("X", Font_ValueText).Height * 1.3)))
                         End If
                     End If
@@ -903,6 +919,8 @@ Module mdlPrintFunctions
                             If last_yPos <> -1 Then Graphic.DrawLine(Pen_Development, CSng(cPosXStart - dev_StepWidth), last_yPos, cPosXStart, actual_yPos)
 
                             last_yPos = actual_yPos
+                        Else
+                            last_yPos = -1
                         End If
                         cPosXStart += dev_StepWidth
                     Next
