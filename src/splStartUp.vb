@@ -16,8 +16,8 @@ Public NotInheritable Class splStartUp
 
         ' Nummern der Application-Version einsetzen
 
-        Version.Text = System.String.Format(Version.Text, My.Application.Info.Version.Major,
-                                                          My.Application.Info.Version.Minor)
+        Version.Text = System.String.Format("Version {0}.{1}.{2}", My.Application.Info.Version.Major,
+                                                          My.Application.Info.Version.Minor, My.Application.Info.Version.Build)
 
         ' Copyright-Information einsetzen
 
