@@ -503,6 +503,7 @@ Partial Public Class frmMain
     Private Sub btnOptions_Click(sender As Object, e As EventArgs) Handles btnOptions.Click
         Dim frmOptions As New frmOptions
         Open_Options(frmOptions)
+        frmOptions.Dispose()
     End Sub
 
     ''' <summary>
