@@ -210,7 +210,7 @@ Partial Public Class frmEvaluation
         For i = 0 To UBound(SumExpName, 1)
             ' An amount of -1 marks an undeterminable value. The pie is hit-tested only while
             ' Total stays above -1.
-            If SumExpAmount(i) > -1 Then
+            If SumExpAmount(i) > -1 And Total > -1 Then
                 Total += SumExpAmount(i)
             Else
                 Total = -1
@@ -441,7 +441,7 @@ Partial Public Class frmEvaluation
         If Not IsNothing(SumExpName) And Not IsNothing(SumExpAmount) Then
             If UBound(SumExpName, 1) = UBound(SumExpAmount, 1) And UBound(SumExpName, 1) = UBound(SumExpShow, 1) Then
                 For i = 0 To UBound(SumExpName, 1)
-                    If SumExpAmount(i) > -1 Then
+                    If SumExpAmount(i) > -1 And Total > -1 Then
                         Total += SumExpAmount(i)
                     Else
                         Total = -1
