@@ -576,6 +576,10 @@ Partial Public Class frmEvaluation
                 Print_DevelopmentChart(e.Graphics, TableDevelopmentExpAll, Sum_NameExpAll, Sum_ShowExpAll, ChartRectExt, StartDate, EndDate, PrintFontNormal)
             End If
         End If
+        BrushGray.Dispose()
+        BrushBlack.Dispose()
+        Schrift.Dispose()
+        StiftSchwarz.Dispose()
     End Sub
 
 End Class
