@@ -70,6 +70,11 @@ Public Class CalculatorTests
             Calc.btnSign.PerformClick()
             Keys(Calc, "*2" & vbCr)
             Assert.Equal("-3", Calc.lblResult.Text)
+            ' A lone "-" from +/- on a fresh display counts as 0.
+            Keys(Calc, ChrW(27))
+            Calc.btnSign.PerformClick()
+            Keys(Calc, "+5" & vbCr)
+            Assert.Equal("5", Calc.lblResult.Text)
             Calc.Close()
         Finally
             CloseAll()

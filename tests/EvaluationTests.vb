@@ -381,6 +381,22 @@ Public Class EvaluationTests
     End Sub
 
     <Fact>
+    Public Sub SubCategLegend_AnErrorBeforeValidAmounts_ShowsErrorShares()
+        Dim Main As frmMain = Nothing
+        Dim Saved As GraphicOpt = GraphicOptions
+        Dim Eval As frmEvaluation = OpenEvaluation(Main, "btnExpenses")
+        Dim SubCateg As New frmEvalSubCateg
+        Try
+            SubCateg.Show()
+            TestHome.CallPrivate(SubCateg, "Show_LegendSubCateg", New String() {"Market", "Bakery"}, New Double() {-1, 50}, SubCateg.dgvLegend)
+            Assert.Equal("Error", SubCateg.dgvLegend.Item(4, 3).Value)
+        Finally
+            SubCateg.Close()
+            Finish(Main, Saved)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub EvaluationData_SumsPerCategoryAndMonth_KeepsShowFlags_AndMarksUnknownCurrencies()
         TestHome.Fresh()
         Dim Main As frmMain = TestHome.StartMain()
@@ -413,10 +429,25 @@ Public Class EvaluationTests
 
             ' An amount in a currency the book does not know makes its month and the total an error.
             Table.Rows.Add(8, "Misc", "Cinema", "", New Date(2026, 11, 4), 7, "XYZ")
+            Table.Rows.Add(9, "Misc", "Cinema", "", New Date(2026, 11, 5), 3, "USD")
             Run()
             Assert.Equal(-1.0, Monthly.Rows(1)(2))
             Assert.Equal(150.0, Monthly.Rows(0)(2))
             Assert.Equal("Error", Total.Text)
+
+            ' A first category whose total is zero, or one without a name, keeps the categories after it.
+            Dim Grouped As DataTable = TableExpVar.Clone()
+            Grouped.Rows.Add(1, "Refund", "Shop", "", New Date(2026, 10, 5), 0, "USD")
+            Grouped.Rows.Add(2, "Misc", "Cinema", "", New Date(2026, 10, 6), 30, "USD")
+            Dim GroupNames(0) As String, GroupAmounts(0) As Double
+            Group_Category_Percent(Grouped, GroupNames, GroupAmounts, New Date(2026, 10, 1), New Date(2026, 10, 31), True)
+            Assert.Equal({"Cinema", "Shop"}, GroupNames)
+            Assert.Equal({30.0, 0.0}, GroupAmounts)
+            Grouped.Rows(0)(2) = ""
+            Grouped.Rows(0)(5) = 10
+            ReDim GroupNames(0), GroupAmounts(0)
+            Group_Category_Percent(Grouped, GroupNames, GroupAmounts, New Date(2026, 10, 1), New Date(2026, 10, 31), True)
+            Assert.Equal({30.0, 10.0}, GroupAmounts)
         Finally
             Main.Close()
         End Try

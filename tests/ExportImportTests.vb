@@ -99,10 +99,17 @@ Public Class ExportImportTests
         Table.Columns.Add("Link")
         Table.Rows.Add("a, b" & vbTab & "c", 1200.5, "http://127.0.0.1/x")
         Table.Rows.Add("d", DBNull.Value, "e")
+        Table.Rows.Add("f", 3.0, DBNull.Value)
         Dim Failed As Boolean = True
+        Dim Said As New List(Of String)
+        Dim Ticker As Timer = Dismisser(Said)
         Write_CSV(Table, Folder & "/comma.csv", ",", Failed)
+        Ticker.Stop()
+        Assert.Empty(Said)
         Assert.False(Failed)
         Assert.Equal("a<comma> b" & vbTab & "c,1200.5,http://127.0.0.1/x", File.ReadAllLines(Folder & "/comma.csv")(1))
+        ' An empty last field is written empty.
+        Assert.Equal("f,3,", File.ReadAllLines(Folder & "/comma.csv")(3))
         Write_CSV(Table, Folder & "/tab.txt", vbTab, Failed)
         Assert.Equal("a, b<tab>c" & vbTab & "1200.5" & vbTab & "http://127.0.0.1/x", File.ReadAllLines(Folder & "/tab.txt")(1))
         Write_HTML(Table, Folder & "/page.html", Failed)
@@ -170,6 +177,7 @@ Public Class ExportImportTests
             Import.btnBackupPath.PerformClick()
             Assert.Equal(Folder, MainOptions.BackUpPath)
             Assert.Equal(1, Import.dgvBackup.RowCount)
+            Assert.Equal("1 backup file found", Import.lblBackup.Text)
             Import.dgvBackup.Rows(0).Selected = True
             Steps(Sub(f) TestHome.Click(f, "OK"))
             Import.btnImport.PerformClick()
@@ -198,6 +206,7 @@ Public Class ExportImportTests
         Steps(Sub(f) TestHome.Click(f, "Yes"))
         Import.cmnBackUpDel.PerformClick()
         Assert.Equal(0, Import.dgvBackup.RowCount)
+        Assert.Equal("0 backup files found", Import.lblBackup.Text)
         Assert.False(File.Exists(Path.Combine(Folder, "Backup_HB90_1.hbb")))
         Assert.False(Directory.Exists(Path.Combine(Folder, "Backup_HB90_1")))
         Import.Close()
@@ -253,6 +262,7 @@ Public Class ExportImportTests
               End Sub, Answer(Said, "OK"))
         Dialog.ShowDialog()
         Assert.True(StaysOpen)
+        Assert.True(Dialog.Cancel)
         Assert.Equal(0, TableIncome.Rows.Count)
 
         File.WriteAllText(Folder & "/HBDaten/DataIncome_90.csv", "ID;Category;Amount" & vbLf & "0;Salary;5" & vbLf)
@@ -261,6 +271,28 @@ Public Class ExportImportTests
         Assert.Equal(0, TableIncome.Rows.Count)
         Assert.Equal({"The field 'Amount' cannot be '<Nothing>'! Please select a field for import.",
                       "File does not correspond to the defined table-format! Read-in not possible."}, Said)
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ImportFile_OfABackupWithALongPath_RestoresIt()
+        Dim Folder As String = NewFolder()
+        TestHome.Fresh()
+        Dim Main As frmMain = TestHome.StartMain()
+        TableIncome.Rows.Add(0L, "Salary", "Job", "kept", #3/5/2026#, 100.0, "EUR")
+        Backup(Folder)
+        Main.Close()
+        TestHome.Fresh()
+        Main = TestHome.StartMain()
+        Dim Import As New frmImport
+        Import.Show()
+        Steps(FileAnswer(Folder & "/Backup_HB90_1.hbb", "Open"))
+        Import.btnImportPath.PerformClick()
+        Assert.EndsWith("...", Import.lblImportPathValue.Text)
+        Steps(Sub(f) TestHome.Click(f, "OK"))
+        Import.btnImport.PerformClick()
+        Assert.False(Import.Visible)
+        Assert.Equal("kept", TableIncome.Rows(0)("Remarks"))
         Main.Close()
     End Sub
 

@@ -49,6 +49,15 @@ Public Class MainWindowTests
             AddEntry(Main, Main.rdbExpFix, "Rent", "")
             AddEntry(Main, Main.rdbExpFix, "Rent", "0")
             Assert.Equal(0, TableExpFix.Rows.Count)
+            ' With a comma decimal separator a zero amount is not added either.
+            Dim Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            Try
+                AddEntry(Main, Main.rdbExpFix, "Rent", "0")
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = Culture
+            End Try
+            Assert.Equal(0, TableExpFix.Rows.Count)
 
             ' With "save default values" on, the amount of a listed category comes back when it is chosen again.
             Main.rdbExpFix.Checked = True
@@ -339,6 +348,8 @@ Public Class MainWindowTests
             Assert.Equal("last 30 days...|-9|30|d", Suggest("30"))
             ' Text it can't read falls back to the selected month.
             Assert.Equal("selected month...|2|1|m", Suggest("xyz"))
+            ' "selected" holds no number word.
+            Assert.Equal("selected month...|2|1|m", Suggest("selected month"))
 
             MainOptions.Language = "Deutsch"
             Assert.Equal("gewählter Tag...|0|1|d", Suggest("heute"))
@@ -346,6 +357,7 @@ Public Class MainWindowTests
             Assert.Equal("die letzten 3 Monate...|-9|3|m", Suggest("letzte 3 Monate"))
             Assert.Equal("die letzten 2 Wochen...|-9|2|w", Suggest("letzte zwei Wochen"))
             Assert.Equal("die letzten 20 Tage...|-9|20|d", Suggest("20"))
+            Assert.Equal("die letzten 3 Quartale...|-9|3|q", Suggest("letzte 3 Quartale"))
             Assert.Equal("dieser Monat...|2|1|m", Suggest("xyz"))
         Finally
             MainOptions.Language = Language

@@ -52,6 +52,7 @@ Public Class OptionsCarryOverTests
     Public Sub Options_Ok_AppliesGeneralAndCurrency_AndTheNextStartAsksThePassword()
         TestHome.Fresh()
         Dim Main As frmMain = TestHome.StartMain()
+        Dim Said As String = Nothing
         TestHome.OnDialog(Sub(f)
             Dim o As frmOptions = DirectCast(f, frmOptions)
             o.cmbGenLanguage.SelectedIndex = 0
@@ -63,10 +64,18 @@ Public Class OptionsCarryOverTests
             o.txtGenPassWordConf.Text = "geheim"
             o.cmbCurrCurrency.SelectedItem = "GBP"
             o.rdbCurrUseFixExchRate.Checked = True
+            ' A rate that is no number is asked for again.
+            o.txtCurFixExchRate.Text = "abc"
+            TestHome.OnDialog(Sub(m)
+                Said = TestHome.MessageText(m)
+                TestHome.Click(m, "OK")
+            End Sub)
+            o.btnOK.PerformClick()
             o.txtCurFixExchRate.Text = "1.5"
             o.btnOK.PerformClick()
         End Sub)
         TestHome.CallPrivate(Main, "btnOptions_Click", Nothing, EventArgs.Empty)
+        Assert.Equal("Please enter a value for the exchange rate of the currency!", Said)
         Assert.Equal("Einnahme", Main.rdbIncome.Text)
         Assert.True(Main.dgvIncome.Columns(3).Visible)
         Main.Close()
@@ -197,6 +206,48 @@ Public Class OptionsCarryOverTests
         Assert.Equal("Miete", Read.Last().Name)
         Categ_ReadIn(Read, Path.Combine(Folder, "KategAusVar.hb"))
         Assert.Equal("Kino", Read.Last().Name)
+    End Sub
+
+    <Fact>
+    Public Sub SubCategoryMove_WithAnEarlierCategoryWhoseListIsAPrefix_MovesTheShownOne()
+        TestHome.Fresh()
+        Dim Main As frmMain = TestHome.StartMain()
+        Dim Shown As String() = Nothing
+        TestHome.OnDialog(Sub(f)
+            Dim o As frmOptions = DirectCast(f, frmOptions)
+            o.tabOptions.SelectedTab = o.tabCategories
+            o.rdbCategInc.Checked = True
+            EnterItem("A", o.btnCategNew)
+            EnterItem("Q0", o.btnSubCategNew)
+            EnterItem("B", o.btnCategNew)
+            EnterItem("Q0", o.btnSubCategNew)
+            EnterItem("Q1", o.btnSubCategNew)
+            o.lstSubCateg.SelectedIndex = 1
+            o.btnCategUp.PerformClick()
+            Shown = o.lstSubCateg.Items.Cast(Of String).ToArray()
+            o.btnOK.PerformClick()
+        End Sub)
+        TestHome.CallPrivate(Main, "btnOptions_Click", Nothing, EventArgs.Empty)
+        Main.Close()
+        Assert.Equal({"Q1", "Q0"}, Shown)
+        Assert.Equal({"Q0", "break"}, CategInc.First(Function(c) c.Name = "A").SubCateg)
+    End Sub
+
+    <Fact>
+    Public Sub RewardAccount_EditCancelled_KeepsItsDate()
+        TestHome.Fresh()
+        Dim Main As frmMain = TestHome.StartMain()
+        TableRewPoints.Rows.Add("Miles", #3/1/2026#, 1200.0, "http://127.0.0.1/m", "card")
+        TestHome.OnDialog(Sub(f)
+            Dim o As frmOptions = DirectCast(f, frmOptions)
+            o.tabOptions.SelectedTab = o.tabRewPoints
+            TestHome.OnDialog(Sub(d) d.Close())
+            o.btnRewEdit.PerformClick()
+            o.btnOK.PerformClick()
+        End Sub)
+        TestHome.CallPrivate(Main, "btnOptions_Click", Nothing, EventArgs.Empty)
+        Main.Close()
+        Assert.Equal(#3/1/2026#, CDate(TableRewPoints.Rows(0)(1)))
     End Sub
 
     <Fact>
@@ -358,6 +409,29 @@ Public Class OptionsCarryOverTests
         Determine_CarryOver(TableCarryOverIncCurrent, TableCarryOverIncome, TableIncome)
         Assert.Equal(0, TableCarryOverIncCurrent.Rows.Count)
         Second.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub CarryOver_OkWithKeepUnchecked_StillAddsTheCheckedItems()
+        TestHome.Fresh()
+        Dim Main As frmMain = TestHome.StartMain()
+        Try
+            MainOptions.CarryOverInc = True
+            TableCarryOverIncCurrent = CarryOverTable({"Salary", "", "", Today, 12.3, "USD", "1_m"})
+            TableCarryOverExpFixCurrent = CarryOverTable()
+            Dim Before As Integer = TableIncome.Rows.Count
+            Using Dialog As New frmCarryOver
+                Dialog.Show()
+                Dialog.chkContCarryOver.Checked = False
+                Dialog.btnOK.PerformClick()
+            End Using
+            Assert.False(MainOptions.CarryOverInc)
+            Assert.Equal(Before + 1, TableIncome.Rows.Count)
+            Assert.Equal(12.3, CDbl(TableIncome.Rows(Before)(5)))
+        Finally
+            TableCarryOverIncCurrent.Rows.Clear()
+            Main.Close()
+        End Try
     End Sub
 
     <Fact>

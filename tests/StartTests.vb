@@ -19,4 +19,17 @@ Public Class StartTests
         Assert.Equal(Categories, Second.cmbCategory.Items.Count)
         Second.Close()
     End Sub
+
+    <Fact>
+    Public Sub FirstStart_BritishCulture_TakesPoundAsBaseCurrency()
+        Dim Folder As String = TestHome.Fresh()
+        Dim Old As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            MainOptions_Read(Path.Combine(Folder, "HB90MainOpt.hb"))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Old
+        End Try
+        Assert.Equal("GBP", MainOptions.BaseCurr.Name)
+    End Sub
 End Class
