@@ -116,109 +116,109 @@ Public Class frmCarryOver
             MainOptions.CarryOverExpFix = False
         End If
 
-            'Go through the datagridview dgvCarryOver and carry over the checked entries....
-            If Me.dgvCarryOver.Rows.Count > 0 Then
-                For i_count = 0 To Me.dgvCarryOver.Rows.Count - 1
+        'Go through the datagridview dgvCarryOver and carry over the checked entries....
+        If Me.dgvCarryOver.Rows.Count > 0 Then
+            For i_count = 0 To Me.dgvCarryOver.Rows.Count - 1
 
-                    ' A checked row is copied into the income or fixed-expense records; while
-                    ' carrying over goes on, an unchecked row is removed from its carry-over table,
-                    ' so it stops recurring.
-                    If Me.dgvCarryOver.Item(1, i_count).Value = True Then
-                        'Pick up income to be carried over
-                        If Me.dgvCarryOver.Item(0, i_count).Value = "Inc" Or
-                                Me.dgvCarryOver.Item(0, i_count).Value = "Ein" Then
-                            row = TableIncome.NewRow
-                            If IsNothing(TableIncome) = False Then
-                                If TableIncome.Rows.Count > 0 Then
-                                    ' The new id is the id of the last row plus one, not the
-                                    ' largest id in the table. Example: if the last row has id 41,
-                                    ' the new row gets 42. An empty table starts at 0.
-                                    row(0) = TableIncome.Rows(TableIncome.Rows.Count - 1)(0) + 1
-                                Else
-                                    row(0) = 0
-                                End If
+                ' A checked row is copied into the income or fixed-expense records; while
+                ' carrying over goes on, an unchecked row is removed from its carry-over table,
+                ' so it stops recurring.
+                If Me.dgvCarryOver.Item(1, i_count).Value = True Then
+                    'Pick up income to be carried over
+                    If Me.dgvCarryOver.Item(0, i_count).Value = "Inc" Or
+                            Me.dgvCarryOver.Item(0, i_count).Value = "Ein" Then
+                        row = TableIncome.NewRow
+                        If IsNothing(TableIncome) = False Then
+                            If TableIncome.Rows.Count > 0 Then
+                                ' The new id is the id of the last row plus one, not the
+                                ' largest id in the table. Example: if the last row has id 41,
+                                ' the new row gets 42. An empty table starts at 0.
+                                row(0) = TableIncome.Rows(TableIncome.Rows.Count - 1)(0) + 1
                             Else
                                 row(0) = 0
                             End If
-                            ' Grid columns 2 to 7 (category, sub category, remarks, date, amount,
-                            ' currency) fill record columns 1 to 6, in that order.
-                            row(1) = Me.dgvCarryOver.Item(2, i_count).Value
-                            row(2) = Me.dgvCarryOver.Item(3, i_count).Value
-                            row(3) = Me.dgvCarryOver.Item(4, i_count).Value
-                            row(4) = Me.dgvCarryOver.Item(5, i_count).Value
-                            row(5) = Me.dgvCarryOver.Item(6, i_count).Value
-                            row(6) = Me.dgvCarryOver.Item(7, i_count).Value
-
-                            TableIncome.Rows.Add(row)
-
                         Else
+                            row(0) = 0
+                        End If
+                        ' Grid columns 2 to 7 (category, sub category, remarks, date, amount,
+                        ' currency) fill record columns 1 to 6, in that order.
+                        row(1) = Me.dgvCarryOver.Item(2, i_count).Value
+                        row(2) = Me.dgvCarryOver.Item(3, i_count).Value
+                        row(3) = Me.dgvCarryOver.Item(4, i_count).Value
+                        row(4) = Me.dgvCarryOver.Item(5, i_count).Value
+                        row(5) = Me.dgvCarryOver.Item(6, i_count).Value
+                        row(6) = Me.dgvCarryOver.Item(7, i_count).Value
 
-                            'Pick up fixed expenses to be carried over
-                            row = TableExpFix.NewRow
-                            If IsNothing(TableExpFix) = False Then
-                                If TableExpFix.Rows.Count > 0 Then
-                                    row(0) = TableExpFix.Rows(TableExpFix.Rows.Count - 1)(0) + 1
-                                Else
-                                    row(0) = 0
-                                End If
+                        TableIncome.Rows.Add(row)
+
+                    Else
+
+                        'Pick up fixed expenses to be carried over
+                        row = TableExpFix.NewRow
+                        If IsNothing(TableExpFix) = False Then
+                            If TableExpFix.Rows.Count > 0 Then
+                                row(0) = TableExpFix.Rows(TableExpFix.Rows.Count - 1)(0) + 1
                             Else
                                 row(0) = 0
                             End If
-                            row(1) = Me.dgvCarryOver.Item(2, i_count).Value
-                            row(2) = Me.dgvCarryOver.Item(3, i_count).Value
-                            row(3) = Me.dgvCarryOver.Item(4, i_count).Value
-                            row(4) = Me.dgvCarryOver.Item(5, i_count).Value
-                            row(5) = Me.dgvCarryOver.Item(6, i_count).Value
-                            row(6) = Me.dgvCarryOver.Item(7, i_count).Value
-
-                            TableExpFix.Rows.Add(row)
-
-                        End If
-
-                    ElseIf Me.chkContCarryOver.Checked Then
-                        'Exclude fixed expenses and income from the carry over automatic table
-                        If Me.dgvCarryOver.Item(0, i_count).Value = "Inc" Or
-                                Me.dgvCarryOver.Item(0, i_count).Value = "Ein" Then
-                            If IsNothing(TableCarryOverIncome) = False Then
-                                If TableCarryOverIncome.Rows.Count > 0 Then
-                                    For i_count_1 = 0 To TableCarryOverIncome.Rows.Count - 1
-                                        ' A row is matched by category, sub category, amount and
-                                        ' currency only, so of several equal entries only the
-                                        ' first one is removed.
-                                        If TableCarryOverIncome.Rows(i_count_1)(0) = Me.dgvCarryOver.Item(2, i_count).Value And
-                                            TableCarryOverIncome.Rows(i_count_1)(1) = Me.dgvCarryOver.Item(3, i_count).Value And
-                                            TableCarryOverIncome.Rows(i_count_1)(4) = Me.dgvCarryOver.Item(6, i_count).Value And
-                                            TableCarryOverIncome.Rows(i_count_1)(5) = Me.dgvCarryOver.Item(7, i_count).Value Then
-                                            TableCarryOverIncome.Rows.RemoveAt(i_count_1)
-                                            ' Leaving the loop right after RemoveAt is required:
-                                            ' the loop bound was fixed before the removal, so
-                                            ' going on would read shifted rows and could run past
-                                            ' the end.
-                                            Exit For
-                                        End If
-                                    Next
-                                End If
-                            End If
                         Else
-                            If IsNothing(TableCarryOverExpFix) = False Then
-                                If TableCarryOverExpFix.Rows.Count > 0 Then
-                                    For i_count_1 = 0 To TableCarryOverExpFix.Rows.Count - 1
-                                        If TableCarryOverExpFix.Rows(i_count_1)(0) = Me.dgvCarryOver.Item(2, i_count).Value And
-                                                TableCarryOverExpFix.Rows(i_count_1)(1) = Me.dgvCarryOver.Item(3, i_count).Value And
-                                                TableCarryOverExpFix.Rows(i_count_1)(4) = Me.dgvCarryOver.Item(6, i_count).Value And
-                                                TableCarryOverExpFix.Rows(i_count_1)(5) = Me.dgvCarryOver.Item(7, i_count).Value Then
-                                            TableCarryOverExpFix.Rows.RemoveAt(i_count_1)
-                                            Exit For
-                                        End If
-                                    Next
-                                End If
-                            End If
+                            row(0) = 0
                         End If
+                        row(1) = Me.dgvCarryOver.Item(2, i_count).Value
+                        row(2) = Me.dgvCarryOver.Item(3, i_count).Value
+                        row(3) = Me.dgvCarryOver.Item(4, i_count).Value
+                        row(4) = Me.dgvCarryOver.Item(5, i_count).Value
+                        row(5) = Me.dgvCarryOver.Item(6, i_count).Value
+                        row(6) = Me.dgvCarryOver.Item(7, i_count).Value
+
+                        TableExpFix.Rows.Add(row)
 
                     End If
 
-                Next
-            End If
+                ElseIf Me.chkContCarryOver.Checked Then
+                    'Exclude fixed expenses and income from the carry over automatic table
+                    If Me.dgvCarryOver.Item(0, i_count).Value = "Inc" Or
+                            Me.dgvCarryOver.Item(0, i_count).Value = "Ein" Then
+                        If IsNothing(TableCarryOverIncome) = False Then
+                            If TableCarryOverIncome.Rows.Count > 0 Then
+                                For i_count_1 = 0 To TableCarryOverIncome.Rows.Count - 1
+                                    ' A row is matched by category, sub category, amount and
+                                    ' currency only, so of several equal entries only the
+                                    ' first one is removed.
+                                    If TableCarryOverIncome.Rows(i_count_1)(0) = Me.dgvCarryOver.Item(2, i_count).Value And
+                                        TableCarryOverIncome.Rows(i_count_1)(1) = Me.dgvCarryOver.Item(3, i_count).Value And
+                                        TableCarryOverIncome.Rows(i_count_1)(4) = Me.dgvCarryOver.Item(6, i_count).Value And
+                                        TableCarryOverIncome.Rows(i_count_1)(5) = Me.dgvCarryOver.Item(7, i_count).Value Then
+                                        TableCarryOverIncome.Rows.RemoveAt(i_count_1)
+                                        ' Leaving the loop right after RemoveAt is required:
+                                        ' the loop bound was fixed before the removal, so
+                                        ' going on would read shifted rows and could run past
+                                        ' the end.
+                                        Exit For
+                                    End If
+                                Next
+                            End If
+                        End If
+                    Else
+                        If IsNothing(TableCarryOverExpFix) = False Then
+                            If TableCarryOverExpFix.Rows.Count > 0 Then
+                                For i_count_1 = 0 To TableCarryOverExpFix.Rows.Count - 1
+                                    If TableCarryOverExpFix.Rows(i_count_1)(0) = Me.dgvCarryOver.Item(2, i_count).Value And
+                                            TableCarryOverExpFix.Rows(i_count_1)(1) = Me.dgvCarryOver.Item(3, i_count).Value And
+                                            TableCarryOverExpFix.Rows(i_count_1)(4) = Me.dgvCarryOver.Item(6, i_count).Value And
+                                            TableCarryOverExpFix.Rows(i_count_1)(5) = Me.dgvCarryOver.Item(7, i_count).Value Then
+                                        TableCarryOverExpFix.Rows.RemoveAt(i_count_1)
+                                        Exit For
+                                    End If
+                                Next
+                            End If
+                        End If
+                    End If
+
+                End If
+
+            Next
+        End If
 
         Me.Close()
 

@@ -127,15 +127,15 @@ Public Class frmExport
     ''' </summary>
     Private Sub lblBackupPathValue_TextChanged(sender As Object, e As EventArgs) Handles lblBackupPathValue.TextChanged
         Using G As Graphics = lblBackupPathValue.CreateGraphics
-        Dim i As Integer
-        Dim tempString As String = ""
-        If G.MeasureString(lblBackupPathValue.Text, lblBackupPathValue.Font).Width > lblBackupPathValue.Width Then
-            For i = 0 To MainOptions.BackUpPath.Length - 1
-                tempString = MainOptions.BackUpPath.Substring(0, i + 1)
-                If (G.MeasureString(tempString + "www", lblBackupPathValue.Font).Width >= lblBackupPathValue.Width) Then Exit For
-            Next
-            lblBackupPathValue.Text = tempString + "..."
-        End If
+            Dim i As Integer
+            Dim tempString As String = ""
+            If G.MeasureString(lblBackupPathValue.Text, lblBackupPathValue.Font).Width > lblBackupPathValue.Width Then
+                For i = 0 To MainOptions.BackUpPath.Length - 1
+                    tempString = MainOptions.BackUpPath.Substring(0, i + 1)
+                    If (G.MeasureString(tempString + "www", lblBackupPathValue.Font).Width >= lblBackupPathValue.Width) Then Exit For
+                Next
+                lblBackupPathValue.Text = tempString + "..."
+            End If
         End Using
     End Sub
 

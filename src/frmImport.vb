@@ -913,19 +913,19 @@ Public Class frmImport
                 For j = 0 To UBound(DataTransferFileArray)
                     Try
                         Using DiBNr As New FileStream(DataTransferFileArray(j), FileMode.Open, FileAccess.Read)
-                        Dim DiZNr As New BinaryReader(DiBNr)
+                            Dim DiZNr As New BinaryReader(DiBNr)
 
-                        ' A .hbb file begins with a length-prefixed string holding its backup
-                        ' date. CDate parses it with the current culture. Files that cannot be
-                        ' opened or parsed are left out of the list without a message.
-                        DtTR = CDate(DiZNr.ReadString)
-                        DataTransferRow = DataTransferTable.NewRow
+                            ' A .hbb file begins with a length-prefixed string holding its backup
+                            ' date. CDate parses it with the current culture. Files that cannot be
+                            ' opened or parsed are left out of the list without a message.
+                            DtTR = CDate(DiZNr.ReadString)
+                            DataTransferRow = DataTransferTable.NewRow
 
-                        DataTransferRow(0) = DtTR
-                        DataTransferRow(1) = DataTransferFileArray(j)
+                            DataTransferRow(0) = DtTR
+                            DataTransferRow(1) = DataTransferFileArray(j)
 
-                        DataTransferTable.Rows.Add(DataTransferRow)
-                        DiZNr.Close()
+                            DataTransferTable.Rows.Add(DataTransferRow)
+                            DiZNr.Close()
                         End Using
                     Catch ex As Exception
                     End Try
@@ -944,16 +944,16 @@ Public Class frmImport
                     For j = 0 To UBound(DataTransferFileArray)
                         Try
                             Using DiBNr As New FileStream(DataTransferFileArray(j), FileMode.Open, FileAccess.Read)
-                            Dim DiZNr As New BinaryReader(DiBNr)
+                                Dim DiZNr As New BinaryReader(DiBNr)
 
-                            DtTR = CDate(DiZNr.ReadString)
-                            DataTransferRow = DataTransferTable.NewRow
+                                DtTR = CDate(DiZNr.ReadString)
+                                DataTransferRow = DataTransferTable.NewRow
 
-                            DataTransferRow(0) = DtTR
-                            DataTransferRow(1) = DataTransferFileArray(j)
+                                DataTransferRow(0) = DtTR
+                                DataTransferRow(1) = DataTransferFileArray(j)
 
-                            DataTransferTable.Rows.Add(DataTransferRow)
-                            DiZNr.Close()
+                                DataTransferTable.Rows.Add(DataTransferRow)
+                                DiZNr.Close()
                             End Using
                         Catch ex As Exception
                         End Try

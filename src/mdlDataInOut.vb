@@ -753,71 +753,71 @@ Module mdlDataInOut
         'Try reading the ReadIn file
         Try
             Using MyXmlReader As XmlReader = XmlReader.Create(Url)
-            'Move to the current data node
-            MyXmlReader.MoveToContent()
-            'Read lines from the Xml-object
-            Dim Node As XNode = XNode.ReadFrom(MyXmlReader)
+                'Move to the current data node
+                MyXmlReader.MoveToContent()
+                'Read lines from the Xml-object
+                Dim Node As XNode = XNode.ReadFrom(MyXmlReader)
 
-            Dim XmlLines() As String = Split(Node.ToString, vbLf)
-            Dim StartPosCurrency As Integer = -1, StartPosRate As Integer = -1
-            Dim StartPostemp As Integer = -1
-            Dim ReadText As String = ""
+                Dim XmlLines() As String = Split(Node.ToString, vbLf)
+                Dim StartPosCurrency As Integer = -1, StartPosRate As Integer = -1
+                Dim StartPostemp As Integer = -1
+                Dim ReadText As String = ""
 
-            'Try reading the ReadIn file
-            If UBound(XmlLines) > 0 Then
-                'Read and convert the Currency-Data
-                ReDim TempCurr(0)
-                TempCurr(0).Name = "EUR"
-                TempCurr(0).Factor = 1
-                TempCurr(0).CurrencyDate = Today
-                For i = 0 To UBound(XmlLines)
-                    StartPosCurrency = -1 : StartPosRate = -1
-                    StartPosCurrency = XmlLines(i).IndexOf("currency")
-                    StartPosRate = XmlLines(i).IndexOf("rate")
-                    If StartPosCurrency > -1 And StartPosRate > -1 Then
-                        ReDim Preserve TempCurr(UBound(TempCurr) + 1)
-                        'First the currency
-                        StartPostemp = StartPosCurrency
-                        Do
-                            If StartPostemp > XmlLines(i).Length - 1 Then Exit Do
-                            If XmlLines(i).Substring(StartPostemp, 1) = Chr(34) Then
-                                TempCurr(UBound(TempCurr)).Name = XmlLines(i).Substring(StartPostemp + 1, 3)
-                                Exit Do
-                            End If
-                            StartPostemp += 1
-                        Loop
-                        'Then the ratio
-                        StartPostemp = StartPosRate
-                        Do
-                            If StartPostemp > XmlLines(i).Length - 1 Then Exit Do
-                            If XmlLines(i).Substring(StartPostemp, 1) = Chr(34) Then
+                'Try reading the ReadIn file
+                If UBound(XmlLines) > 0 Then
+                    'Read and convert the Currency-Data
+                    ReDim TempCurr(0)
+                    TempCurr(0).Name = "EUR"
+                    TempCurr(0).Factor = 1
+                    TempCurr(0).CurrencyDate = Today
+                    For i = 0 To UBound(XmlLines)
+                        StartPosCurrency = -1 : StartPosRate = -1
+                        StartPosCurrency = XmlLines(i).IndexOf("currency")
+                        StartPosRate = XmlLines(i).IndexOf("rate")
+                        If StartPosCurrency > -1 And StartPosRate > -1 Then
+                            ReDim Preserve TempCurr(UBound(TempCurr) + 1)
+                            'First the currency
+                            StartPostemp = StartPosCurrency
+                            Do
+                                If StartPostemp > XmlLines(i).Length - 1 Then Exit Do
+                                If XmlLines(i).Substring(StartPostemp, 1) = Chr(34) Then
+                                    TempCurr(UBound(TempCurr)).Name = XmlLines(i).Substring(StartPostemp + 1, 3)
+                                    Exit Do
+                                End If
                                 StartPostemp += 1
-                                ReadText = ""
-                                Do
-                                    If XmlLines(i).Substring(StartPostemp, 1) = Chr(34) Then Exit Do
-                                    ReadText &= XmlLines(i).Substring(StartPostemp, 1)
+                            Loop
+                            'Then the ratio
+                            StartPostemp = StartPosRate
+                            Do
+                                If StartPostemp > XmlLines(i).Length - 1 Then Exit Do
+                                If XmlLines(i).Substring(StartPostemp, 1) = Chr(34) Then
                                     StartPostemp += 1
-                                Loop
-                                TempCurr(UBound(TempCurr)).Factor = Val(ReadText)
-                                Exit Do
-                            End If
-                            StartPostemp += 1
-                        Loop
-                        'Finally the date
-                        TempCurr(UBound(TempCurr)).CurrencyDate = Today
-                    End If
-                Next
-                'Recalculate the factors to base-currency
-                For i = 0 To UBound(TempCurr)
-                    If MainOptions.BaseCurr.Name = TempCurr(i).Name Then DefFact = TempCurr(i).Factor
-                Next
-                'Recalculate the conversion factors with factor base currency Euro to base-currency
-                For i = 0 To UBound(TempCurr)
-                    TempCurr(i).Factor = DefFact / TempCurr(i).Factor
-                Next
-                'Now save the currencies we just read in where the names match (This makes it compatible to new Currencies)
-                TransferCurr(Currencies, TempCurr)
-            End If
+                                    ReadText = ""
+                                    Do
+                                        If XmlLines(i).Substring(StartPostemp, 1) = Chr(34) Then Exit Do
+                                        ReadText &= XmlLines(i).Substring(StartPostemp, 1)
+                                        StartPostemp += 1
+                                    Loop
+                                    TempCurr(UBound(TempCurr)).Factor = Val(ReadText)
+                                    Exit Do
+                                End If
+                                StartPostemp += 1
+                            Loop
+                            'Finally the date
+                            TempCurr(UBound(TempCurr)).CurrencyDate = Today
+                        End If
+                    Next
+                    'Recalculate the factors to base-currency
+                    For i = 0 To UBound(TempCurr)
+                        If MainOptions.BaseCurr.Name = TempCurr(i).Name Then DefFact = TempCurr(i).Factor
+                    Next
+                    'Recalculate the conversion factors with factor base currency Euro to base-currency
+                    For i = 0 To UBound(TempCurr)
+                        TempCurr(i).Factor = DefFact / TempCurr(i).Factor
+                    Next
+                    'Now save the currencies we just read in where the names match (This makes it compatible to new Currencies)
+                    TransferCurr(Currencies, TempCurr)
+                End If
             End Using
         Catch ex As Exception
             'Nothing to do here
