@@ -292,15 +292,15 @@ Public Class frmCalculator
     Private Sub lblResult_TextChanged(sender As Object, e As EventArgs) Handles lblResult.TextChanged
         If lblResult.Text <> "" Then
             Dim i As Integer = 0
-            Dim UC As String
-            Dim DS As Boolean = False
+            Dim Character As String
+            Dim SeparatorFound As Boolean = False
             While i < lblResult.Text.Length
-                UC = lblResult.Text.Substring(i, 1)
-                Select Case UC
+                Character = lblResult.Text.Substring(i, 1)
+                Select Case Character
                     Case DecSeperator.NumberDecimalSeparator
-                        If Not DS Then
+                        If Not SeparatorFound Then
                             i += 1
-                            DS = True
+                            SeparatorFound = True
                         Else
                             lblResult.Text = lblResult.Text.Remove(i, 1)
                         End If

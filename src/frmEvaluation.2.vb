@@ -132,20 +132,20 @@ Partial Public Class frmEvaluation
 
         ' The right margin is 12 pixels and the buttons are 15 pixels apart. They are placed right
         ' to left, starting from btnHelp.
-        Dim scalef As Single = 12
-        Dim factorr As Single = 12
+        Dim BottomMargin As Single = 12
+        Dim RightMargin As Single = 12
 
         'sets locations of the controls
-        btnHelp.Left = ClientSize.Width - factorr - btnHelp.Width
+        btnHelp.Left = ClientSize.Width - RightMargin - btnHelp.Width
         btnOptions.Left = btnHelp.Left - 15 - btnOptions.Width
         btnPrint.Left = btnOptions.Left - 15 - btnPrint.Width
         cmbShow.Left = btnPrint.Left - 15 - cmbShow.Width
-        lblShow.Left = cmbShow.Left - factorr - lblShow.Width
+        lblShow.Left = cmbShow.Left - RightMargin - lblShow.Width
 
         'set size of picEval
-        picEval.Width = ClientSize.Width - picEval.Left - factorr
+        picEval.Width = ClientSize.Width - picEval.Left - RightMargin
         ' The chart ends 12 pixels above the status strip.
-        picEval.Height = ClientSize.Height - picEval.Top - stsStatus.Height - scalef
+        picEval.Height = ClientSize.Height - picEval.Top - stsStatus.Height - BottomMargin
 
         'set location of dgvDistribution
         dgvDistribution.Top = grpDistr.Bottom + 20

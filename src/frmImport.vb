@@ -285,20 +285,20 @@ Public Class frmImport
     Private Sub btnImport_Click(sender As Object, e As EventArgs) Handles btnImport.Click
         ' Both child dialogs are created up front. At most one of them is shown, depending on the
         ' selected mode.
-        Dim fsrcw As New frmImportConfirm()
-        Dim fsrc As New frmImportFile()
+        Dim ConfirmForm As New frmImportConfirm()
+        Dim FileForm As New frmImportFile()
         Dim success As Boolean = False
 
         If (rdbRestore.Checked) Then
             If (dgvBackup.RowCount > 0) Then
                 If (dgvBackup.SelectedRows.Count > 0) Then
-                    fsrcw.TableName = "Backup"
+                    ConfirmForm.TableName = "Backup"
                     ' Only the first selected row is restored, by the full path in column 1.
-                    fsrcw.FileName = dgvBackup.SelectedRows(0).Cells(1).Value
-                    fsrcw.ShowDialog()
+                    ConfirmForm.FileName = dgvBackup.SelectedRows(0).Cells(1).Value
+                    ConfirmForm.ShowDialog()
 
                     ' This dialog stays open when the confirm dialog was cancelled.
-                    If Not fsrcw.Cancel Then
+                    If Not ConfirmForm.Cancel Then
                         Me.Close()
                     End If
                 Else
@@ -345,10 +345,10 @@ Public Class frmImport
                 ' The decision is made on the full chosen path. A .hbb file is restored as a whole
                 ' backup instead of being imported into one table.
                 If (ImportFileName.Contains(".hbb")) Then 'Restore from Hbb file
-                    fsrcw.TableName = "Backup"
-                    fsrcw.FileName = ImportFileName
-                    fsrcw.ShowDialog()
-                    If Not fsrcw.Cancel Then
+                    ConfirmForm.TableName = "Backup"
+                    ConfirmForm.FileName = ImportFileName
+                    ConfirmForm.ShowDialog()
+                    If Not ConfirmForm.Cancel Then
                         Me.Close()
                     End If
                 Else
@@ -356,20 +356,20 @@ Public Class frmImport
                     ' cmbImportTable. Any other index leaves TableName unset.
                     Select Case cmbImportTable.SelectedIndex
                         Case 0
-                            fsrc.TableName = "Income"
+                            FileForm.TableName = "Income"
                         Case 1
-                            fsrc.TableName = "ExpFix"
+                            FileForm.TableName = "ExpFix"
                         Case 2
-                            fsrc.TableName = "ExpVar"
+                            FileForm.TableName = "ExpVar"
                         Case 3
-                            fsrc.TableName = "RewardPoints"
+                            FileForm.TableName = "RewardPoints"
                         Case Else
                     End Select
 
-                    fsrc.FileName = ImportFileName
+                    FileForm.FileName = ImportFileName
 
-                    fsrc.ShowDialog()
-                    If Not fsrc.Cancel Then
+                    FileForm.ShowDialog()
+                    If Not FileForm.Cancel Then
                         Me.Close()
                     End If
                 End If
@@ -386,8 +386,8 @@ Public Class frmImport
 
             End If
         End If
-        fsrcw.Dispose()
-        fsrc.Dispose()
+        ConfirmForm.Dispose()
+        FileForm.Dispose()
     End Sub
 
     Private Sub SetLanguageImport()
