@@ -1,7 +1,7 @@
 Imports System.Reflection
 
 ''' <summary>
-''' The jobs of the main window (issue 4) and its two small dialogs (issue 3), through frmMain's
+''' The jobs of the main window and its two small dialogs, through frmMain's
 ''' own handlers as a user reaches them.
 ''' </summary>
 Public Class MainWindowTests
@@ -231,7 +231,7 @@ Public Class MainWindowTests
         End Try
     End Sub
 
-    ''' <summary>frmStartEndDate through the period list of the main window (issue 3).</summary>
+    ''' <summary>frmStartEndDate through the period list of the main window.</summary>
     <Fact>
     Public Sub UserDefinedPeriod_InMainWindow_OkTakesTheDates_CancelKeepsThem()
         TestHome.Fresh()
@@ -270,7 +270,7 @@ Public Class MainWindowTests
         End Try
     End Sub
 
-    ''' <summary>frmStartEndDate through the period list of the evaluation window (issue 3).</summary>
+    ''' <summary>frmStartEndDate through the period list of the evaluation window.</summary>
     <Fact>
     Public Sub UserDefinedPeriod_InEvaluationWindow_TakesTheDates()
         TestHome.Fresh()
@@ -297,7 +297,7 @@ Public Class MainWindowTests
         End Try
     End Sub
 
-    ''' <summary>frmInfo through the Info button (issue 3).</summary>
+    ''' <summary>frmInfo through the Info button.</summary>
     <Fact>
     Public Sub InfoButton_ShowsTitleVersionCopyright_AndCloses()
         TestHome.Fresh()
