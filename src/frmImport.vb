@@ -417,14 +417,7 @@ Public Class frmImport
                 lblBackupPath.Text = "Pfad"
 
                 ' Needs the grid already filled by Show_BackupImport to count rows.
-                If dgvBackup.Rows.Count = 1 Then
-                    lblBackup.Text = CStr(dgvBackup.Rows.Count) & " Backup Datei gefunden"
-                Else
-                    lblBackup.Text = CStr(dgvBackup.Rows.Count) & " Backup Dateien gefunden"
-                End If
-                ' lblBackup is AutoSize, so after the text changes it is moved to keep its right
-                ' edge on the grid's right edge.
-                lblBackup.Left = dgvBackup.Right - lblBackup.Width
+                Call Show_BackupCount()
 
                 rdbCarryOver.Text = "Daten aus früheren Versionen übernehmen..."
 
@@ -467,13 +460,7 @@ Public Class frmImport
 
                 rdbRestore.Text = "Restore data from an earlier point in time..."
                 lblBackupPath.Text = "Path"
-                If dgvBackup.Rows.Count = 1 Then
-                    lblBackup.Text = CStr(dgvBackup.Rows.Count) & " backup file found"
-                Else
-                    lblBackup.Text = CStr(dgvBackup.Rows.Count) & " backup files found"
-                End If
-
-                lblBackup.Left = dgvBackup.Right - lblBackup.Width
+                Call Show_BackupCount()
 
                 rdbCarryOver.Text = "Carry over data from previous versions..."
 
@@ -513,13 +500,7 @@ Public Class frmImport
 
                 rdbRestore.Text = "Restore data from an earlier point in time..."
                 lblBackupPath.Text = "Path"
-                If dgvBackup.Rows.Count = 1 Then
-                    lblBackup.Text = CStr(dgvBackup.Rows.Count) & " backup file found"
-                Else
-                    lblBackup.Text = CStr(dgvBackup.Rows.Count) & " backup files found"
-                End If
-
-                lblBackup.Left = dgvBackup.Right - lblBackup.Width
+                Call Show_BackupCount()
 
                 rdbCarryOver.Text = "Carry over data from previous versions..."
 
@@ -971,6 +952,10 @@ Public Class frmImport
         dgvBackup.Sort(dgvBackup.Columns(0), ListSortDirection.Descending)
     End Sub
 
+    ''' <summary>
+    ''' Shows the number of listed backups. lblBackup is AutoSize, so after the text changes it is
+    ''' moved to keep its right edge on the grid's right edge.
+    ''' </summary>
     Private Sub Show_BackupCount()
         Select Case MainOptions.Language
             Case "Deutsch"
