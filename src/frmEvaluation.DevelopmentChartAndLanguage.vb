@@ -50,7 +50,7 @@ Partial Public Class frmEvaluation
         End If
         'If the graphic size is 0 do nothing
         If GraphicSize = 0 Or GraphicSizeX = 0 Then
-            penAxis.Dispose() : penGridLines.Dispose() : brushTitle.Dispose() : penDevelopment.Dispose() : brushDevelopmentActual.Dispose()
+            DisposeAll(penAxis, penGridLines, brushTitle, penDevelopment, brushDevelopmentActual)
             Return
         End If
         'Settings:
@@ -193,7 +193,7 @@ Partial Public Class frmEvaluation
         End If
 
 
-        penAxis.Dispose() : penGridLines.Dispose() : brushTitle.Dispose() : penDevelopment.Dispose() : brushDevelopmentActual.Dispose() : FontTitle.Dispose()
+        DisposeAll(penAxis, penGridLines, brushTitle, penDevelopment, brushDevelopmentActual, FontTitle)
     End Sub
 
     Public Sub SetLanguageEvaluation()
