@@ -1265,6 +1265,7 @@ Module mdlDataInOut
                                 Else
                                     TempField(FeldCount) = Replace(TempField(FeldCount), "<br>", " ")
                                 End If
+                                TempField(FeldCount) = Replace(TempField(FeldCount), "<semicolon>", ";")
                             End If
                             TempDataRow(FeldCount) = TempField(FeldCount)
                         Next
@@ -1356,7 +1357,7 @@ Module mdlDataInOut
                                             TempDataRow(j) = CDate(NewDate)
                                         End If
                                     Else
-                                        TempDataRow(j) = CStr(TempField(k))
+                                        TempDataRow(j) = CStr(Replace(TempField(k), "<semicolon>", ";"))
                                     End If
                                     Exit For
                                 End If
@@ -1447,6 +1448,8 @@ Module mdlDataInOut
                                         TempField = Replace(TempField, ",", "<comma>")
                                     ElseIf (IsNumeric(TempField) = False) And (Delim = vbTab) Then
                                         TempField = Replace(TempField, vbTab, "<tab>")
+                                    ElseIf (IsNumeric(TempField) = False) And (Delim = ";") Then
+                                        TempField = Replace(TempField, ";", "<semicolon>")
                                     End If
                                     'Add field and delimiter
                                     Zeile &= TempField & Delim
@@ -1466,6 +1469,8 @@ Module mdlDataInOut
                                 TempField = Replace(TempField, ",", "<comma>")
                             ElseIf (IsNumeric(TempField) = False) And (Delim = vbTab) Then
                                 TempField = Replace(TempField, vbTab, "<tab>")
+                            ElseIf (IsNumeric(TempField) = False) And (Delim = ";") Then
+                                TempField = Replace(TempField, ";", "<semicolon>")
                             End If
                             Zeile &= TempField
                             WriteBin.WriteLine(Zeile)

@@ -119,10 +119,10 @@ Public Class ExportImportTests
     End Sub
 
     <Fact>
-    Public Sub WriteCsv_ThenReadCsvDef_KeepsARemarkWithALineBreakInItsRecord()
+    Public Sub WriteCsv_ThenReadCsvDef_KeepsARemarkWithALineBreakOrSemicolonInItsRecord()
         Dim Folder As String = NewFolder()
         HBData_Read(Folder & "/")
-        TableIncome.Rows.Add(0L, "Salary", "Job", "first" & vbLf & "second", #3/5/2026#, 10.0, "EUR")
+        TableIncome.Rows.Add(0L, "Salary", "Job", "first;" & vbLf & "second", #3/5/2026#, 10.0, "EUR")
         TableIncome.Rows.Add(1L, "Gift", "", "", #3/6/2026#, 20.0, "EUR")
         Dim Failed As Boolean
         Directory.CreateDirectory(Folder & "/HBDaten")
@@ -134,7 +134,7 @@ Public Class ExportImportTests
         Try
             Assert.Empty(Said)
             Assert.Equal(2, TableIncome.Rows.Count)
-            Assert.Equal("first" & vbNewLine & "second", TableIncome.Rows(0)("Remarks"))
+            Assert.Equal("first;" & vbNewLine & "second", TableIncome.Rows(0)("Remarks"))
             Assert.Equal(20.0, TableIncome.Rows(1)("Amount"))
         Finally
             TableIncome.Rows.Clear()
@@ -219,7 +219,7 @@ Public Class ExportImportTests
         TestHome.Fresh()
         Dim Main As frmMain = TestHome.StartMain()
         TableIncome.Rows.Add(0L, "Salary", "Job", "", #3/5/2026#, 100.0, "EUR")
-        File.WriteAllText(Folder & "/in.csv", "Amount;Date;Category;Note" & vbLf & "12.5;3/13/2026;Imported;hello" & vbLf & "-7;3/14/2026;Imported;x" & vbLf)
+        File.WriteAllText(Folder & "/in.csv", "Amount;Date;Category;Note" & vbLf & "12.5;3/13/2026;Imported;hello<semicolon> world" & vbLf & "-7;3/14/2026;Imported;x" & vbLf)
         Dim Import As New frmImport
         Import.Show()
         Steps(FileAnswer(Folder & "/in.csv", "Open"))
@@ -240,7 +240,7 @@ Public Class ExportImportTests
         Assert.False(Import.Visible)
         Assert.Equal(3, TableIncome.Rows.Count)
         Assert.Equal({1L, 2L}, {TableIncome.Rows(1)("ID"), TableIncome.Rows(2)("ID")})
-        Assert.Equal({"hello", ""}, {TableIncome.Rows(1)("Sub category"), TableIncome.Rows(1)("Remarks")})
+        Assert.Equal({"hello; world", ""}, {TableIncome.Rows(1)("Sub category"), TableIncome.Rows(1)("Remarks")})
         Assert.Equal({12.5, 7.0}, {TableIncome.Rows(1)("Amount"), TableIncome.Rows(2)("Amount")})
         Assert.Equal(#3/13/2026#, TableIncome.Rows(1)("Date"))
         Assert.Equal(MainOptions.DefCurr.Name, TableIncome.Rows(1)("Currency"))
