@@ -217,10 +217,9 @@ Public Class frmCurrCalculator
             End If
         Next
 
-        Dim result As Single
+        Dim result As Double
         ' Converts into the other box's currency. Example: value 10, source factor 2, target
-        ' factor 4 gives 10 * 2 / 4 = 5.00. The result is stored as Single, so large amounts lose
-        ' precision before formatting.
+        ' factor 4 gives 10 * 2 / 4 = 5.00.
         result = value * InCurrency.Factor / OutCurrency.Factor
 
         If InputField Then

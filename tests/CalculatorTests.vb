@@ -128,6 +128,10 @@ Public Class CalculatorTests
             Enter(Conv, "txtOutPut_KeyPress")
             Assert.Equal("40.00", Conv.txtInput.Text)
             Assert.EndsWith("1 EUR = 1.2500 USD", Conv.lblInfo.Text)
+            ' A seven-digit amount keeps its cents.
+            Conv.txtInput.Text = "1234567.89"
+            Enter(Conv, "txtInput_KeyPress")
+            Assert.Equal("1543209.86", Conv.txtOutPut.Text)
             Conv.Close()
             Assert.True(Main.btnCurrCalc.Enabled)
         Finally
