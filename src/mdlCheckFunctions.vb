@@ -65,7 +65,7 @@ Module mdlCheckFunctions
             Next
             If found Then
                 Eingabe = Eingabe.Remove(i, 1)
-                SelIndex -= 1
+                If i < SelIndex Then SelIndex -= 1
             Else
                 i += 1
             End If

@@ -80,9 +80,12 @@ Public Class MainWindowTests
             AddEntry(Main, Main.rdbIncome, "Salary", "100")
             AddEntry(Main, Main.rdbIncome, "Bonus", "50")
             ' The added row is selected; OK in the edit dialog saves, closing it keeps the row.
+            ' Its remark, as an import may bring it, holds a character that the remark box strips.
+            TableIncome.Select("Category = 'Bonus'")(0)("Remarks") = "milk; eggs"
             TestHome.OnDialog(Sub(f) EditAmount(f, "52.3", True))
             Main.btnIncEdit.PerformClick()
             Assert.Contains("52.3", Column(TableIncome, 5))
+            Assert.Contains("milk eggs", Column(TableIncome, 3))
             TestHome.OnDialog(Sub(f) EditAmount(f, "99", False))
             TestHome.CallPrivate(Main.dgvIncome, "OnDoubleClick", EventArgs.Empty)
             Assert.DoesNotContain("99", Column(TableIncome, 5))
