@@ -12,7 +12,7 @@ Module mdlCheckFunctions
         Dim objNfi As NumberFormatInfo = NumberFormatInfo.CurrentInfo
 
         ' Keeps digits and the first decimal separator of the current culture. SelIndex drops by
-        ' one for each removed character.
+        ' one for each removed character before it.
         If Eingabe = "" Then Exit Sub
 
         i = 0
@@ -33,11 +33,11 @@ Module mdlCheckFunctions
                         ' i stays put after a removal because the next character moves into
                         ' position i.
                         Eingabe = Eingabe.Remove(i, 1) 'sonst - weitere Komma löschen
-                        SelIndex -= 1
+                        If i < SelIndex Then SelIndex -= 1
                     End If
                 Case Else
                     Eingabe = Eingabe.Remove(i, 1) 'alle anderen Zeichen löschen
-                    SelIndex -= 1
+                    If i < SelIndex Then SelIndex -= 1
             End Select
         Loop
     End Sub

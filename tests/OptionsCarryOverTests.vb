@@ -281,6 +281,9 @@ Public Class OptionsCarryOverTests
         Main.tabTableMain.SelectedTab = Main.tabRewPoints
         Application.DoEvents()
         Main.dgvRewPoints.Rows(0).Selected = True
+        ' A balance brought in by an import may hold a sign, which the balance box strips.
+        Main.txtRewBalance.Text = "-50"
+        Assert.Equal("50", Main.txtRewBalance.Text)
         Main.txtRewBalance.Text = "1234.5"
         TestHome.CallPrivate(Main, "txtRewBalance_KeyPress", Main.txtRewBalance, New KeyPressEventArgs(ChrW(13)))
         Main.Close()
